@@ -9,6 +9,14 @@ Public Class frmAccessLevelsReport
 
     Dim ClsL As New Utilities.clsLanguage
 
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+    End Sub
+
     ''' <summary>
     ''' Must be set before btnOk is clicked, since the report reads CommonUser.UserId.
     ''' </summary>

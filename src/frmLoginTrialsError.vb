@@ -10,7 +10,7 @@ Public Class frmLoginTrialsError
         Try
             ' Runs on load, before any fill opens the connection, so the password from system
             ' settings is joined to the configured string.
-            cnPririnor.ConnectionString += ";password=" + clsCommon.SystemSettings.DataSourcePassword
+            cnPririnor.ConnectionString += ";password=" + Common.clsCommon.SystemSettings.DataSourcePassword
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try

@@ -10,7 +10,7 @@ Public Enum SqlType
     TinyInt
     Bit
     Float
-    Decimal
+    [Decimal]
     Money
     DateTime
     NVarChar

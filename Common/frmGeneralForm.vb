@@ -4,27 +4,44 @@
 Public Class frmGeneralForm
     Inherits System.Windows.Forms.Form
 
-    Private rebinding As Boolean
+    Private lists As New List(Of ListControl)
+    Private held As New Dictionary(Of ListControl, [Delegate])
+    Private rebinding As New List(Of ListControl)
 
     ''' <summary>
-    ''' Mono's list controls bind a combo whose DataSource is a DataSet to the DataSet itself and
-    ''' ignore the table part of a "table.column" member, so they would list nothing. Such a combo
-    ''' is pointed at the table and the bare column names before the screen loads, and again
-    ''' whenever the screen changes its members.
+    ''' Two things Mono's Windows Forms do otherwise than the screens expect are set right before
+    ''' the screen is shown:
+    ''' - its list controls bind a combo whose DataSource is a DataSet to the DataSet itself and
+    '''   ignore the table part of a "table.column" member, so they would list nothing: such a combo
+    '''   is pointed at the table and the bare column names, now and whenever the screen changes
+    '''   its members;
+    ''' - its DateTimePicker reads a bound Text only in the picker's own format, so a date bound to
+    '''   Text is formatted that way.
     ''' </summary>
-    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
-        BindListsToTables(Me)
-        MyBase.OnLoad(e)
+    Protected Overrides Sub OnCreateControl()
+        PrepareControls(Me)
+        Hold(lists)
+        Try
+            For Each list As ListControl In lists
+                AddHandler list.DisplayMemberChanged, AddressOf ListMembersChanged
+                AddHandler list.ValueMemberChanged, AddressOf ListMembersChanged
+                ListMembersChanged(list, EventArgs.Empty)
+            Next
+        Finally
+            Release()
+        End Try
+        MyBase.OnCreateControl()
     End Sub
 
-    Private Sub BindListsToTables(ByVal parent As Control)
+    Private Sub PrepareControls(ByVal parent As Control)
         For Each c As Control In parent.Controls
             If TypeOf c Is ListControl Then
-                AddHandler CType(c, ListControl).DisplayMemberChanged, AddressOf ListMembersChanged
-                AddHandler CType(c, ListControl).ValueMemberChanged, AddressOf ListMembersChanged
-                ListMembersChanged(c, EventArgs.Empty)
+                lists.Add(CType(c, ListControl))
+            ElseIf TypeOf c Is DateTimePicker AndAlso c.DataBindings("Text") IsNot Nothing Then
+                c.DataBindings("Text").FormattingEnabled = True
+                c.DataBindings("Text").FormatString = If(CType(c, DateTimePicker).Format = DateTimePickerFormat.Custom, CType(c, DateTimePicker).CustomFormat, Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern)
             End If
-            BindListsToTables(c)
+            PrepareControls(c)
         Next
     End Sub
 
@@ -34,22 +51,53 @@ Public Class frmGeneralForm
         If TypeOf list.DataSource Is DataSet AndAlso list.DisplayMember.Contains(".") Then
             table = CType(list.DataSource, DataSet).Tables(list.DisplayMember.Split("."c)(0))
         End If
-        If rebinding OrElse table Is Nothing Then Return
+        If table Is Nothing OrElse rebinding.Contains(list) Then Return
         Dim prefix As String = table.TableName & "."
         Dim display As String = list.DisplayMember, value As String = list.ValueMember
         If list.DataSource Is table AndAlso Not display.StartsWith(prefix, StringComparison.OrdinalIgnoreCase) _
             AndAlso Not value.StartsWith(prefix, StringComparison.OrdinalIgnoreCase) Then Return
         If display.StartsWith(prefix, StringComparison.OrdinalIgnoreCase) Then display = display.Substring(prefix.Length)
         If value.StartsWith(prefix, StringComparison.OrdinalIgnoreCase) Then value = value.Substring(prefix.Length)
-        rebinding = True
+        Dim own As Boolean = held.Count = 0
+        If own Then Hold(New ListControl() {list})
         Try
+            rebinding.Add(list)
             list.DataSource = Nothing
             list.DataSource = table
             list.DisplayMember = display
             list.ValueMember = value
         Finally
-            rebinding = False
+            rebinding.Remove(list)
+            If own Then Release()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Holds back the screen's own SelectedIndexChanged handlers while combos are rebound: that is
+    ''' no choice of the user, and the screen may not have loaded yet.
+    ''' </summary>
+    Private Sub Hold(ByVal controls As IEnumerable(Of ListControl))
+        Dim key As Object = GetType(ComboBox).GetField("SelectedIndexChangedEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)?.GetValue(Nothing)
+        If key Is Nothing Then Return
+        For Each list As ListControl In controls
+            Dim handler As [Delegate] = Events(list)(key)
+            If handler IsNot Nothing Then
+                Events(list).RemoveHandler(key, handler)
+                held.Add(list, handler)
+            End If
+        Next
+    End Sub
+
+    Private Sub Release()
+        Dim key As Object = GetType(ComboBox).GetField("SelectedIndexChangedEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)?.GetValue(Nothing)
+        For Each pair As KeyValuePair(Of ListControl, [Delegate]) In held
+            Events(pair.Key).AddHandler(key, pair.Value)
+        Next
+        held.Clear()
+    End Sub
+
+    Private Shadows Function Events(ByVal list As ListControl) As System.ComponentModel.EventHandlerList
+        Return GetType(System.ComponentModel.Component).GetProperty("Events", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(list)
+    End Function
 
 End Class

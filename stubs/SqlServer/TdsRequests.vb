@@ -116,7 +116,8 @@ Friend Class TdsRequestReader
     Private Function ReadParameter() As RpcParameter
         Dim p As New RpcParameter
         p.Name = ReadUnicode(ReadByte())
-        p.IsOutput = (ReadByte() And 1) <> 0
+        Dim status As Byte = ReadByte()
+        p.IsOutput = (status And 1) <> 0
         Dim type As Byte = ReadByte()
         Select Case type
             ' Fixed-length types.
@@ -213,6 +214,8 @@ Friend Class TdsRequestReader
             Case Else
                 Throw New NotSupportedException(String.Format("parameter {0}: data type 0x{1:X2} is not supported", p.Name, type))
         End Select
+        ' The client marks a parameter whose value it does not supply (VB Nothing) as "default".
+        If (status And 2) <> 0 Then p.Value = Nothing
         Return p
     End Function
 

@@ -340,7 +340,18 @@ Public Class frmDataEntry
         End If
         If cm.Count > 0 Then cm.Position = 0
         cm.Refresh()
-        If cm.Count > 0 Then RaiseEvent PositionChanged(cm.Position)
+        If cm.Count > 0 Then
+            RaiseEvent PositionChanged(cm.Position)
+        Else
+            ' With no row the bindings may keep the last values shown: the controls are cleared.
+            For Each bnd As Binding In cm.Bindings
+                If TypeOf bnd.Control Is ListControl Then
+                    CType(bnd.Control, ListControl).SelectedIndex = -1
+                ElseIf Not TypeOf bnd.Control Is DateTimePicker Then
+                    bnd.Control.Text = ""
+                End If
+            Next
+        End If
     End Sub
 
     Private Sub WriteEntryLog(ByVal id As Integer, ByVal mode As UpdateMode)

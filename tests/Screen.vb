@@ -47,6 +47,12 @@ Public Module Screen
         Next
     End Sub
 
+    ''' <summary>Clicks a button of a record screen's toolbar: New, Save, Delete, First, Previous, Next, Last, Browse, Print.</summary>
+    Public Sub Tool(ByVal frm As Form, ByVal name As String)
+        frm.Controls.OfType(Of ToolStrip)().First().Items("tbn" & name).PerformClick()
+        Pump()
+    End Sub
+
     Public Function Control(Of T As System.Windows.Forms.Control)(ByVal frm As Form, ByVal name As String) As T
         Return CType(frm.Controls.Find(name, True)(0), T)
     End Function
@@ -65,7 +71,9 @@ Public Module Screen
                 cmd.Parameters.AddWithValue(CStr(args(i)), args(i + 1))
             Next
             Dim dt As New DataTable
-            dt.Load(cmd.ExecuteReader())
+            Using reader As SqlDataReader = cmd.ExecuteReader()
+                If reader.FieldCount > 0 Then dt.Load(reader)
+            End Using
             Return dt
         End Using
     End Function

@@ -14,7 +14,7 @@ fi
 export MONO_IOMAP=all
 runner=$(ls ~/.nuget/packages/nunit.consolerunner/3.16.3/tools/nunit3-console.exe)
 set +e
-mono "$runner" tests/bin/Release/net48/Security.Tests.dll --inprocess --noheader --work=tests/bin "$@"
+mono "$runner" tests/bin/Release/net48/Security.Tests.dll --inprocess --workers=0 --noheader --work=tests/bin "$@"
 code=$?
 python3 - <<'PY'
 import xml.etree.ElementTree as ET

@@ -14,7 +14,8 @@ Public Class frmGeneralForm
     ''' - its list controls bind a combo whose DataSource is a DataSet to the DataSet itself and
     '''   ignore the table part of a "table.column" member, so they would list nothing: such a combo
     '''   is pointed at the table and the bare column names, now and whenever the screen changes
-    '''   its members;
+    '''   its members; and when its list is filled anew it may leave no item selected while the
+    '''   list stands on a row, so the selection follows the list again;
     ''' - its DateTimePicker reads a bound Text only in the picker's own format, so a date bound to
     '''   Text is formatted that way.
     ''' </summary>
@@ -66,10 +67,24 @@ Public Class frmGeneralForm
             list.DataSource = table
             list.DisplayMember = display
             list.ValueMember = value
+            Dim cm As CurrencyManager = CType(BindingContext(table), CurrencyManager)
+            AddHandler cm.ListChanged, Sub() FollowList(list, cm)
         Finally
             rebinding.Remove(list)
             If own Then Release()
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Selects the item the list stands on again, without telling the screen: for the screen the
+    ''' selection has not changed.
+    ''' </summary>
+    Private Sub FollowList(ByVal list As ListControl, ByVal cm As CurrencyManager)
+        If list.SelectedIndex <> -1 OrElse cm.Position < 0 Then Return
+        Dim own As Boolean = held.Count = 0
+        If own Then Hold(New ListControl() {list})
+        list.SelectedIndex = cm.Position
+        If own Then Release()
     End Sub
 
     ''' <summary>

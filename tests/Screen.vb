@@ -5,9 +5,11 @@ Imports System.Reflection
 ''' (a timer on the screens' own thread), and reads or writes the database beside them.
 ''' </summary>
 Public Module Screen
-    ''' <summary>The texts of the message boxes shown since the last Open.</summary>
+    ''' <summary>The texts of the message boxes shown since the last Open, and the file names the save dialogs proposed.</summary>
     Public Messages As New List(Of String)
-    ''' <summary>Answers for the next dialogs: a String for an input box (Nothing = Cancel), a DialogResult for a message box.</summary>
+    ''' <summary>Answers for the next dialogs: a String for an input box (Nothing = Cancel), a browser (the text to search
+    ''' for) or a save dialog (a path ending in .xlsx), a DialogResult for a message box, or an Action(Of Form) that
+    ''' reads and answers any other dialog itself.</summary>
     Public Answers As New Queue(Of Object)
     Private WithEvents Watch As New Timer With {.Interval = 50}
     Public User As Common.clsSecurity
@@ -28,9 +30,24 @@ Public Module Screen
             If Not f.Modal Then Continue For
             Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             Dim answer As Object = If(Answers.Count > 0, Answers.Dequeue(), Nothing)
-            If text IsNot Nothing Then
+            Dim owner As FieldInfo = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Dim save As SaveFileDialog = If(owner Is Nothing, Nothing, TryCast(owner.GetValue(f), SaveFileDialog))
+            Dim search As Control() = f.Controls.Find("txtSearch", True)
+            If TypeOf answer Is Action(Of Form) Then
+                CType(answer, Action(Of Form))(f)
+            ElseIf text IsNot Nothing Then
                 Messages.Add(CStr(text.GetValue(f)))
                 f.DialogResult = If(TypeOf answer Is DialogResult, answer, DialogResult.OK)
+            ElseIf save IsNot Nothing AndAlso TypeOf answer Is String AndAlso CStr(answer).EndsWith(".xlsx") Then
+                ' Mono's save dialog: the proposed file name goes to Messages, the answer into its box.
+                Dim box As ComboBox = GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(save)
+                Messages.Add(box.Text)
+                box.Text = CStr(answer)
+                CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(save), Button).PerformClick()
+            ElseIf search.Length > 0 AndAlso answer IsNot Nothing Then
+                ' The browser: the answer is searched for and the first row found is chosen.
+                search(0).Text = CStr(answer)
+                f.AcceptButton.PerformClick()
             Else
                 Dim box As TextBox = f.Controls.OfType(Of TextBox)().FirstOrDefault()
                 If box IsNot Nothing AndAlso answer IsNot Nothing Then box.Text = CStr(answer)

@@ -143,30 +143,18 @@
         Dim button As Button = Control(Of Button)(frm, "btnActive")
         Assert.IsTrue(button.Visible, "setting 5/340 is on")
 
-        ' The rows the dialog's grid shows, read while it is open. Screen's timer would close the
-        ' dialog as soon as it is shown, so it waits while this test's own timer reads and closes it.
-        Dim watch As Timer = GetType(Screen).GetField("_Watch", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        ' The rows the dialog's grid shows, read while it is open.
         Dim shown As New List(Of String)
         Dim readOnlyGrid As Boolean
-        Dim hook As New Timer With {.Interval = 10}
-        AddHandler hook.Tick, Sub()
-                                  Dim dialog As Form = Application.OpenForms.OfType(Of Common.frmGridShow)().FirstOrDefault()
-                                  If dialog Is Nothing Then Return
-                                  Dim grid As DataGridView = dialog.Controls.OfType(Of DataGridView)().First()
-                                  readOnlyGrid = grid.ReadOnly
-                                  For Each r As DataGridViewRow In grid.Rows
-                                      shown.Add(r.Cells("Name").Value & "|" & r.Cells("userId").Value & "|" & r.Cells("Status").Value)
-                                  Next
-                                  dialog.DialogResult = DialogResult.Cancel
-                              End Sub
-        watch.Stop()
-        hook.Start()
-        Try
-            button.PerformClick()
-        Finally
-            hook.Dispose()
-            watch.Start()
-        End Try
+        Answers.Enqueue(New Action(Of Form)(Sub(dialog)
+                                                Dim grid As DataGridView = dialog.Controls.OfType(Of DataGridView)().First()
+                                                readOnlyGrid = grid.ReadOnly
+                                                For Each r As DataGridViewRow In grid.Rows
+                                                    shown.Add(r.Cells("Name").Value & "|" & r.Cells("userId").Value & "|" & r.Cells("Status").Value)
+                                                Next
+                                                dialog.DialogResult = DialogResult.Cancel
+                                            End Sub))
+        button.PerformClick()
 
         Assert.Contains("م " & active & "|" & active & "|Active", shown)
         Assert.Contains("م " & gone & "|" & gone & "|Logged Out", shown)

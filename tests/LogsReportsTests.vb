@@ -144,6 +144,8 @@ Imports CrystalDecisions.Windows.Forms
         Query(sql, "@u", a, "@s", 1, "@acl", "00000005")
         Query(sql, "@u", a, "@s", 2, "@acl", "00000002")
         Query(sql, "@u", b, "@s", 2, "@acl", "00000001")
+        ' No access stored at all (NULL) grants nothing.
+        Query(sql, "@u", b, "@s", 1, "@acl", DBNull.Value)
         Dim ua As String = "acl" & t & " مستخدم acl" & t & " ", ub As String = "alt" & t & " مستخدم alt" & t & " "
         Dim frm As Form = Screen.Open("frmUserAccessLevelsReport")
         Dim rows As Func(Of String()) = Function() Values(ReportRows(frm), "UserId", "UserName", "systemName", "procedureName")

@@ -1,3 +1,4 @@
+' Part of the SQL Server stand-in (see Program.vb), not SQL Server.
 ' One database of the stand-in: a SQLite file with the catalog of declared column types and the
 ' stored procedures in two tables of its own (__columns, __procs).
 
@@ -8,9 +9,6 @@ Friend Class ColumnDef
     Public Type As TypeInfo
     Public Nullable As Boolean = True
     Public Identity As Boolean
-    ''' <summary>T-SQL text of the DEFAULT expression, or Nothing.</summary>
-    Public DefaultText As String
-    Public DefaultExpression As ScalarExpression
 End Class
 
 Friend Class TableInfo
@@ -86,7 +84,7 @@ Friend Class DbFile
         SqlFunctions.Register(mConn)
         Execute("PRAGMA journal_mode=WAL")
         Execute("PRAGMA synchronous=NORMAL")
-        Execute("CREATE TABLE IF NOT EXISTS __columns (tbl TEXT NOT NULL, ord INTEGER NOT NULL, name TEXT NOT NULL, type TEXT NOT NULL, length INTEGER, prec INTEGER, scale INTEGER, nullable INTEGER, ident INTEGER, dflt TEXT, pk INTEGER, PRIMARY KEY (tbl, ord))")
+        Execute("CREATE TABLE IF NOT EXISTS __columns (tbl TEXT NOT NULL, ord INTEGER NOT NULL, name TEXT NOT NULL, type TEXT NOT NULL, length INTEGER, prec INTEGER, scale INTEGER, nullable INTEGER, ident INTEGER, pk INTEGER, PRIMARY KEY (tbl, ord))")
         Execute("CREATE TABLE IF NOT EXISTS __procs (name TEXT NOT NULL PRIMARY KEY, definition TEXT NOT NULL)")
         LoadCatalog()
     End Sub
@@ -102,16 +100,16 @@ Friend Class DbFile
     Public Sub LoadCatalog()
         Tables.Clear()
         Procs.Clear()
-        For Each r As Object() In Rows("SELECT tbl, name, type, length, prec, scale, nullable, ident, dflt, pk FROM __columns ORDER BY tbl, ord", Nothing)
+        For Each r As Object() In Rows("SELECT tbl, name, type, length, prec, scale, nullable, ident, pk FROM __columns ORDER BY tbl, ord", Nothing)
             Dim t As TableInfo = Nothing
             If Not Tables.TryGetValue(CStr(r(0)), t) Then
                 t = New TableInfo With {.Name = CStr(r(0))}
                 Tables.Add(t.Name, t)
             End If
             Dim c As New ColumnDef With {.Name = CStr(r(1)), .Type = New TypeInfo(CStr(r(2)), CInt(r(3)), CInt(r(4)), CInt(r(5))),
-                .Nullable = CLng(r(6)) <> 0, .Identity = CLng(r(7)) <> 0, .DefaultText = If(IsNull(r(8)), Nothing, CStr(r(8)))}
+                .Nullable = CLng(r(6)) <> 0, .Identity = CLng(r(7)) <> 0}
             c.SqlName = Quote(c.Name)
-            If CLng(r(9)) <> 0 Then t.HasPrimaryKey = True
+            If CLng(r(8)) <> 0 Then t.HasPrimaryKey = True
             t.Columns.Add(c)
         Next
         For Each r As Object() In Rows("SELECT name, definition FROM __procs", Nothing)
@@ -200,9 +198,9 @@ Friend Class DbFile
             Dim c As ColumnDef = t.Columns(i)
             Dim p As New Dictionary(Of String, Object) From {
                 {"@t", t.Name}, {"@o", i}, {"@n", c.Name}, {"@ty", c.Type.Name}, {"@l", c.Type.Length}, {"@p", c.Type.Precision}, {"@s", c.Type.Scale},
-                {"@nu", If(c.Nullable, 1, 0)}, {"@i", If(c.Identity, 1, 0)}, {"@d", If(c.DefaultText, CObj(DBNull.Value))},
+                {"@nu", If(c.Nullable, 1, 0)}, {"@i", If(c.Identity, 1, 0)},
                 {"@pk", If(pkColumns.Contains(c.Name, StringComparer.OrdinalIgnoreCase), 1, 0)}}
-            Execute("INSERT INTO __columns (tbl, ord, name, type, length, prec, scale, nullable, ident, dflt, pk) VALUES (@t, @o, @n, @ty, @l, @p, @s, @nu, @i, @d, @pk)", p)
+            Execute("INSERT INTO __columns (tbl, ord, name, type, length, prec, scale, nullable, ident, pk) VALUES (@t, @o, @n, @ty, @l, @p, @s, @nu, @i, @pk)", p)
         Next
         Tables(t.Name) = t
     End Sub
@@ -214,14 +212,7 @@ Friend Class DbFile
     End Sub
 
     Public Sub SaveProc(ByVal name As String, ByVal text As String)
-        Execute("INSERT OR REPLACE INTO __procs (name, definition) VALUES (@n, @d)", New Dictionary(Of String, Object) From {{"@n", name}, {"@d", text}})
-        Dim old As ProcInfo = FindProc(name)
-        If old IsNot Nothing Then Procs.Remove(old.Name)
+        Execute("INSERT INTO __procs (name, definition) VALUES (@n, @d)", New Dictionary(Of String, Object) From {{"@n", name}, {"@d", text}})
         Procs(name) = New ProcInfo With {.Name = name, .Text = text}
-    End Sub
-
-    Public Sub DropProc(ByVal p As ProcInfo)
-        Execute("DELETE FROM __procs WHERE name = @n", New Dictionary(Of String, Object) From {{"@n", p.Name}})
-        Procs.Remove(p.Name)
     End Sub
 End Class

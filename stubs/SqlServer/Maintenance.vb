@@ -1,3 +1,4 @@
+' Part of the SQL Server stand-in (see Program.vb), not SQL Server.
 ' BACKUP, RESTORE and DBCC SHRINKFILE. A backup is a consistent copy of the database's SQLite
 ' file; RESTORE copies it back into the live database, whoever else is connected.
 
@@ -9,9 +10,6 @@ Partial Public Class Session
     End Function
 
     Private Function DiskPath(ByVal devices As IList(Of DeviceInfo), ByVal sc As Scope) As String
-        If devices.Count <> 1 OrElse devices(0).DeviceType <> DeviceType.Disk OrElse devices(0).PhysicalDevice Is Nothing Then
-            Throw Translator.Unsupported("backup devices other than one DISK = 'file'")
-        End If
         Dim path As String = EvalString(devices(0).PhysicalDevice, sc)
         If path Is Nothing Then Throw New TsqlError(3201, "Cannot open backup device ''. Operating system error 123(The filename, directory name, or volume label syntax is incorrect.).")
         Return path
@@ -31,10 +29,7 @@ Partial Public Class Session
 
     Private Shared Function StatsStep(ByVal kinds As IEnumerable(Of KeyValuePair(Of String, ScalarExpression))) As Integer
         For Each k As KeyValuePair(Of String, ScalarExpression) In kinds
-            If k.Key = "Stats" Then
-                If TypeOf k.Value Is IntegerLiteral Then Return Math.Max(1, Math.Min(100, Integer.Parse(DirectCast(k.Value, IntegerLiteral).Value, Inv)))
-                Return 10
-            End If
+            If k.Key = "Stats" Then Return Math.Max(1, Math.Min(100, Integer.Parse(DirectCast(k.Value, IntegerLiteral).Value, Inv)))
         Next
         Return 0
     End Function
@@ -91,16 +86,14 @@ Partial Public Class Session
         EmitDone(sc, Nothing, False)
     End Sub
 
-    ''' <summary>BACKUP LOG ... WITH TRUNCATE_ONLY (or NO_LOG): empties the log.</summary>
+    ''' <summary>BACKUP LOG ... WITH TRUNCATE_ONLY: empties the log.</summary>
     Private Sub ExecBackupLog(ByVal st As BackupTransactionLogStatement, ByVal sc As Scope)
         Dim db As DbFile = FindDatabase(DatabaseNameOf(st.DatabaseName, sc))
-        If st.Devices.Count > 0 Then Throw Translator.Unsupported("BACKUP LOG to a device")
         db.TruncateLog()
         EmitDone(sc, Nothing, False)
     End Sub
 
     Private Sub ExecRestore(ByVal st As RestoreStatement, ByVal sc As Scope)
-        If st.Kind <> RestoreStatementKind.Database Then Throw Translator.Unsupported("RESTORE " & st.Kind.ToString())
         Dim name As String = DatabaseNameOf(st.DatabaseName, sc)
         If name Is Nothing Then Throw New TsqlError(911, "Database '' does not exist. Make sure that the name is entered correctly.")
         Dim device As String = DiskPath(st.Devices, sc)
@@ -135,22 +128,11 @@ Partial Public Class Session
     End Sub
 
     Private Sub ExecDbcc(ByVal st As DbccStatement, ByVal sc As Scope)
-        If st.Command <> DbccCommand.ShrinkFile Then Throw Translator.Unsupported("DBCC " & st.Command.ToString().ToUpperInvariant())
-        If st.Literals.Count = 0 Then Throw New TsqlError(102, "Incorrect syntax near ')'.", 15)
         Dim db As DbFile = CurrentDb
-        Dim arg As ScalarExpression = st.Literals(0).Value
-        Dim fileName As String
-        If TypeOf arg Is IdentifierLiteral Then
-            fileName = DirectCast(arg, IdentifierLiteral).Value
-        ElseIf TypeOf arg Is ColumnReferenceExpression Then
-            Dim ids As IList(Of Identifier) = DirectCast(arg, ColumnReferenceExpression).MultiPartIdentifier.Identifiers
-            fileName = ids(ids.Count - 1).Value
-        Else
-            fileName = EvalString(arg, sc)
-        End If
+        Dim fileName As String = EvalString(st.Literals(0).Value, sc)
         Dim fileId As Integer = 0
-        If String.Equals(fileName, db.Name & "_Data", StringComparison.OrdinalIgnoreCase) OrElse fileName = "1" Then fileId = 1
-        If String.Equals(fileName, db.Name & "_Log", StringComparison.OrdinalIgnoreCase) OrElse fileName = "2" Then fileId = 2
+        If String.Equals(fileName, db.Name & "_Data", StringComparison.OrdinalIgnoreCase) Then fileId = 1
+        If String.Equals(fileName, db.Name & "_Log", StringComparison.OrdinalIgnoreCase) Then fileId = 2
         If fileId = 0 Then
             Throw New TsqlError(8985, "Could not locate file '" & fileName & "' for database '" & db.Name & "' in sys.database_files. The file either does not exist, or was dropped.")
         End If

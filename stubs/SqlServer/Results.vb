@@ -1,3 +1,4 @@
+' Part of the SQL Server stand-in (see Program.vb), not SQL Server.
 ' What one batch or RPC call of a session gives back, in order: the TDS layer turns each item
 ' into its tokens (COLMETADATA/ROW, DONE/DONEINPROC/DONEPROC, ERROR, INFO, ENVCHANGE,
 ' RETURNSTATUS, RETURNVALUE).

@@ -1,3 +1,4 @@
+' Part of the SQL Server stand-in (see Program.vb), not SQL Server.
 ' One client connection: its current database and SET NOCOUNT, and the running of batches and
 ' RPC calls statement by statement. A statement's error is reported and the batch goes on.
 
@@ -13,11 +14,8 @@ Friend Class Scope
     Public ReadOnly Emit As Action(Of BatchItem)
     Public InProc As Boolean
     Public ProcName As String = ""
-    Public Depth As Integer
     Public ReturnValue As Integer
     Public Returned As Boolean
-    Public Breaking As Boolean
-    Public Continuing As Boolean
 
     Public Sub New(ByVal emit As Action(Of BatchItem))
         Me.Emit = emit
@@ -52,7 +50,6 @@ Partial Public Class Session
     Friend NoCount As Boolean
     Friend LastIdentity As Object
     Friend RowCount As Long
-    Friend LastError As Integer
 
     Friend Sub New(ByVal engine As Engine, ByVal database As String)
         Me.engine = engine
@@ -95,8 +92,6 @@ Partial Public Class Session
                 Dim name As String = ProcBaseName(procName)
                 If String.Equals(name, "sp_executesql", StringComparison.OrdinalIgnoreCase) Then
                     SpExecuteSql(args, sc)
-                ElseIf String.Equals(name, "sp_reset_connection", StringComparison.OrdinalIgnoreCase) Then
-                    Reset()
                 Else
                     CallProc(name, args, sc)
                 End If
@@ -121,7 +116,6 @@ Partial Public Class Session
             NoCount = False
             LastIdentity = Nothing
             RowCount = 0
-            LastError = 0
         End SyncLock
     End Sub
 
@@ -180,13 +174,12 @@ Partial Public Class Session
 
     Private Sub ExecList(ByVal statements As IList(Of TSqlStatement), ByVal sc As Scope)
         For Each st As TSqlStatement In statements
-            If sc.Returned OrElse sc.Breaking OrElse sc.Continuing Then Exit For
+            If sc.Returned Then Exit For
             ExecOne(st, sc)
         Next
     End Sub
 
     Private Sub EmitError(ByVal ex As TsqlError, ByVal sc As Scope, ByVal line As Integer)
-        LastError = ex.Number
         sc.Emit(New ErrorItem With {.Number = ex.Number, .Severity = ex.Severity, .State = ex.State, .Message = ex.Message, .ProcName = sc.ProcName, .LineNumber = Math.Max(1, line)})
     End Sub
 
@@ -250,11 +243,9 @@ Partial Public Class Session
             Case TypeOf st Is DeclareVariableStatement : ExecDeclare(DirectCast(st, DeclareVariableStatement), sc)
             Case TypeOf st Is SetVariableStatement
                 Dim sv As SetVariableStatement = DirectCast(st, SetVariableStatement)
-                If sv.Expression Is Nothing Then Throw Translator.Unsupported("this SET statement")
-                Dim expr As ScalarExpression = sv.Expression
-                If sv.AssignmentKind <> AssignmentKind.Equals Then expr = CompoundExpression(sv.Variable, sv.AssignmentKind, sv.Expression)
+                If sv.Expression Is Nothing OrElse sv.AssignmentKind <> AssignmentKind.Equals Then Throw Translator.Unsupported("this SET statement")
                 Dim t As TypeInfo = Nothing
-                Dim v As Object = Eval(expr, sc, t)
+                Dim v As Object = Eval(sv.Expression, sc, t)
                 Assign(sc, sv.Variable.Name, v, t)
             Case TypeOf st Is IfStatement
                 Dim s As IfStatement = DirectCast(st, IfStatement)
@@ -268,16 +259,9 @@ Partial Public Class Session
                 While Not sc.Returned
                     If Not EvalBool(s.Predicate, sc) Then Exit While
                     ExecOne(s.Statement, sc)
-                    sc.Continuing = False
-                    If sc.Breaking Then
-                        sc.Breaking = False
-                        Exit While
-                    End If
                 End While
             Case TypeOf st Is BeginEndBlockStatement
                 ExecList(DirectCast(st, BeginEndBlockStatement).StatementList.Statements, sc)
-            Case TypeOf st Is BreakStatement : sc.Breaking = True
-            Case TypeOf st Is ContinueStatement : sc.Continuing = True
             Case TypeOf st Is ReturnStatement
                 Dim r As ReturnStatement = DirectCast(st, ReturnStatement)
                 If r.Expression IsNot Nothing Then
@@ -302,24 +286,12 @@ Partial Public Class Session
                 For Each so As SchemaObjectName In s.Objects
                     Dim t As TableInfo = CurrentDb.FindTable(so.BaseIdentifier.Value)
                     If t Is Nothing Then
-                        If s.IsIfExists Then Continue For
                         Throw New TsqlError(3701, "Cannot drop the table '" & Translator.ObjectName(so) & "', because it does not exist or you do not have permission.", 11, 5)
                     End If
                     CurrentDb.DropTable(t)
                 Next
                 EmitDone(sc, Nothing, False)
-            Case TypeOf st Is ProcedureStatementBody : ExecCreateProcedure(DirectCast(st, ProcedureStatementBody), sc)
-            Case TypeOf st Is DropProcedureStatement
-                Dim s As DropProcedureStatement = DirectCast(st, DropProcedureStatement)
-                For Each so As SchemaObjectName In s.Objects
-                    Dim p As ProcInfo = CurrentDb.FindProc(so.BaseIdentifier.Value)
-                    If p Is Nothing Then
-                        If s.IsIfExists Then Continue For
-                        Throw New TsqlError(3701, "Cannot drop the procedure '" & Translator.ObjectName(so) & "', because it does not exist or you do not have permission.", 11, 5)
-                    End If
-                    CurrentDb.DropProc(p)
-                Next
-                EmitDone(sc, Nothing, False)
+            Case TypeOf st Is CreateProcedureStatement : ExecCreateProcedure(DirectCast(st, CreateProcedureStatement), sc)
             Case TypeOf st Is CreateDatabaseStatement
                 Dim name As String = DirectCast(st, CreateDatabaseStatement).DatabaseName.Value
                 If engine.FindDb(name) IsNot Nothing Then Throw New TsqlError(1801, "Database '" & name & "' already exists. Choose a different database name.")
@@ -329,25 +301,10 @@ Partial Public Class Session
             Case TypeOf st Is BackupTransactionLogStatement : ExecBackupLog(DirectCast(st, BackupTransactionLogStatement), sc)
             Case TypeOf st Is RestoreStatement : ExecRestore(DirectCast(st, RestoreStatement), sc)
             Case TypeOf st Is DbccStatement : ExecDbcc(DirectCast(st, DbccStatement), sc)
-            Case TypeOf st Is SetOnOffStatement, TypeOf st Is SetCommandStatement, TypeOf st Is SetTransactionIsolationLevelStatement
-                ' Other SET options are accepted and have no effect here.
             Case Else
                 Throw Translator.Unsupported("the statement " & st.GetType().Name)
         End Select
     End Sub
-
-    Private Shared Function CompoundExpression(ByVal target As VariableReference, ByVal kind As AssignmentKind, ByVal value As ScalarExpression) As ScalarExpression
-        Dim be As New BinaryExpression With {.FirstExpression = target, .SecondExpression = value}
-        Select Case kind
-            Case AssignmentKind.AddEquals : be.BinaryExpressionType = BinaryExpressionType.Add
-            Case AssignmentKind.SubtractEquals : be.BinaryExpressionType = BinaryExpressionType.Subtract
-            Case AssignmentKind.MultiplyEquals : be.BinaryExpressionType = BinaryExpressionType.Multiply
-            Case AssignmentKind.DivideEquals : be.BinaryExpressionType = BinaryExpressionType.Divide
-            Case AssignmentKind.ModEquals : be.BinaryExpressionType = BinaryExpressionType.Modulo
-            Case Else : Throw Translator.Unsupported("this assignment operator")
-        End Select
-        Return be
-    End Function
 
     ''' <summary>The value of an expression without FROM, in storage form.</summary>
     Friend Function Eval(ByVal e As ScalarExpression, ByVal sc As Scope, ByRef type As TypeInfo) As Object
@@ -384,7 +341,6 @@ Partial Public Class Session
     End Sub
 
     Private Sub ExecSelect(ByVal st As SelectStatement, ByVal sc As Scope)
-        If st.Into IsNot Nothing Then Throw Translator.Unsupported("SELECT ... INTO")
         Dim isAssignment As Boolean = False
         Dim qspec As QuerySpecification = TryCast(st.QueryExpression, QuerySpecification)
         If qspec IsNot Nothing Then
@@ -393,7 +349,7 @@ Partial Public Class Session
             Next
         End If
         Dim tr As New Translator(Me, sc)
-        Dim qo As QueryOut = tr.Query(st.QueryExpression, Nothing, isAssignment)
+        Dim qo As QueryOut = tr.Query(st.QueryExpression, Nothing)
         Dim rows As Long = 0
         Dim rs As New ResultSetItem
         Dim data As List(Of Object()) = CurrentDb.Rows(qo.Sql, tr.Params)
@@ -438,14 +394,7 @@ Partial Public Class Session
     Private Sub ExecDeclare(ByVal st As DeclareVariableStatement, ByVal sc As Scope)
         For Each d As DeclareVariableElement In st.Declarations
             Dim name As String = d.VariableName.Value
-            If sc.Vars.ContainsKey(name) Then Throw New TsqlError(134, "The variable name '" & name & "' has already been declared. Variable names must be unique within a query batch or stored procedure.", 15)
-            Dim v As New Variable With {.Name = name, .Type = TypeInfo.FromDataType(d.DataType, 1)}
-            sc.Vars(name) = v
-            If d.Value IsNot Nothing Then
-                Dim t As TypeInfo = Nothing
-                Dim value As Object = Eval(d.Value, sc, t)
-                v.Value = Cast(value, t, v.Type)
-            End If
+            sc.Vars(name) = New Variable With {.Name = name, .Type = TypeInfo.FromDataType(d.DataType, 1)}
         Next
     End Sub
 
@@ -461,54 +410,33 @@ Partial Public Class Session
     Private Sub ExecCreateTable(ByVal st As CreateTableStatement, ByVal sc As Scope)
         Dim db As DbFile = CurrentDb
         Dim name As String = st.SchemaObjectName.BaseIdentifier.Value
-        If name.StartsWith("#") Then Throw Translator.Unsupported("temporary tables")
         If db.FindTable(name) IsNot Nothing OrElse db.FindProc(name) IsNot Nothing Then Throw New TsqlError(2714, "There is already an object named '" & name & "' in the database.")
-        If st.Definition Is Nothing Then Throw Translator.Unsupported("this CREATE TABLE")
         Dim table As New TableInfo With {.Name = name}
         Dim pk As New List(Of String)
-        Dim uniques As New List(Of List(Of String))
-        Dim seed As Long = 1
         For Each cd As ColumnDefinition In st.Definition.ColumnDefinitions
-            If cd.ComputedColumnExpression IsNot Nothing Then Throw Translator.Unsupported("computed columns")
             Dim c As New ColumnDef With {.Name = cd.ColumnIdentifier.Value, .Type = TypeInfo.FromDataType(cd.DataType, 1)}
             c.SqlName = DbFile.Quote(c.Name)
             If cd.IdentityOptions IsNot Nothing Then
-                If Not c.Type.IsInteger AndAlso Not c.Type.IsExact Then Throw New TsqlError(2749, "Identity column '" & c.Name & "' must be of data type int, bigint, smallint, tinyint, or decimal or numeric with a scale of 0, and constrained to be nonnullable.")
                 c.Identity = True
                 c.Nullable = False
-                If TypeOf cd.IdentityOptions.IdentitySeed Is IntegerLiteral Then seed = Long.Parse(DirectCast(cd.IdentityOptions.IdentitySeed, IntegerLiteral).Value, Inv)
             End If
-            If cd.DefaultConstraint IsNot Nothing Then c.DefaultText = FragmentText(cd.DefaultConstraint.Expression)
             For Each con As ConstraintDefinition In cd.Constraints
                 If TypeOf con Is NullableConstraintDefinition Then
                     c.Nullable = DirectCast(con, NullableConstraintDefinition).Nullable AndAlso Not c.Identity
                 ElseIf TypeOf con Is UniqueConstraintDefinition Then
-                    If DirectCast(con, UniqueConstraintDefinition).IsPrimaryKey Then
-                        pk.Add(c.Name)
-                    Else
-                        uniques.Add(New List(Of String) From {c.Name})
-                    End If
-                ElseIf TypeOf con Is DefaultConstraintDefinition Then
-                    c.DefaultText = FragmentText(DirectCast(con, DefaultConstraintDefinition).Expression)
+                    pk.Add(c.Name)
                 End If
             Next
             table.Columns.Add(c)
         Next
         For Each con As ConstraintDefinition In st.Definition.TableConstraints
-            Dim u As UniqueConstraintDefinition = TryCast(con, UniqueConstraintDefinition)
-            If u Is Nothing Then Continue For
+            Dim u As UniqueConstraintDefinition = DirectCast(con, UniqueConstraintDefinition)
             Dim cols As New List(Of String)
             For Each cs As ColumnWithSortOrder In u.Columns
                 Dim ids As IList(Of Identifier) = cs.Column.MultiPartIdentifier.Identifiers
-                Dim c As ColumnDef = table.FindColumn(ids(ids.Count - 1).Value)
-                If c Is Nothing Then Throw New TsqlError(1911, "Column name '" & ids(ids.Count - 1).Value & "' does not exist in the target table or view.")
-                cols.Add(c.Name)
+                cols.Add(table.FindColumn(ids(ids.Count - 1).Value).Name)
             Next
-            If u.IsPrimaryKey Then
-                pk = cols
-            Else
-                uniques.Add(cols)
-            End If
+            pk = cols
         Next
         For Each c As ColumnDef In table.Columns
             If pk.Contains(c.Name, StringComparer.OrdinalIgnoreCase) Then c.Nullable = False
@@ -527,21 +455,11 @@ Partial Public Class Session
             End If
         Next
         Dim withoutRowid As Boolean = False
-        If pk.Count > 0 Then
-            If identity Is Nothing Then
-                defs.Add("PRIMARY KEY (" & String.Join(", ", pk.Select(Function(n) DbFile.Quote(n))) & ")")
-                withoutRowid = True
-            ElseIf Not (pk.Count = 1 AndAlso String.Equals(pk(0), identity.Name, StringComparison.OrdinalIgnoreCase)) Then
-                uniques.Add(pk)
-            End If
+        If pk.Count > 0 AndAlso identity Is Nothing Then
+            defs.Add("PRIMARY KEY (" & String.Join(", ", pk.Select(Function(n) DbFile.Quote(n))) & ")")
+            withoutRowid = True
         End If
-        For Each u As List(Of String) In uniques
-            defs.Add("UNIQUE (" & String.Join(", ", u.Select(Function(n) DbFile.Quote(n))) & ")")
-        Next
         db.Execute("CREATE TABLE " & DbFile.Quote(name) & " (" & String.Join(", ", defs) & ")" & If(withoutRowid, " WITHOUT ROWID", ""))
-        If identity IsNot Nothing AndAlso seed <> 1 Then
-            db.Execute("INSERT INTO sqlite_sequence (name, seq) VALUES (@n, @s)", New Dictionary(Of String, Object) From {{"@n", name}, {"@s", seed - 1}})
-        End If
         db.SaveTable(table, pk)
         EmitDone(sc, Nothing, False)
     End Sub
@@ -549,13 +467,7 @@ Partial Public Class Session
     Private Sub ExecCreateProcedure(ByVal st As ProcedureStatementBody, ByVal sc As Scope)
         Dim db As DbFile = CurrentDb
         Dim name As String = st.ProcedureReference.Name.BaseIdentifier.Value
-        Dim existing As ProcInfo = db.FindProc(name)
-        If TypeOf st Is CreateProcedureStatement Then
-            If existing IsNot Nothing OrElse db.FindTable(name) IsNot Nothing Then Throw New TsqlError(2714, "There is already an object named '" & name & "' in the database.")
-        ElseIf TypeOf st Is AlterProcedureStatement Then
-            If existing Is Nothing Then Throw New TsqlError(208, "Invalid object name '" & name & "'.")
-        End If
-        If existing IsNot Nothing Then name = existing.Name
+        If db.FindProc(name) IsNot Nothing OrElse db.FindTable(name) IsNot Nothing Then Throw New TsqlError(2714, "There is already an object named '" & name & "' in the database.")
         db.SaveProc(name, FragmentText(st))
         EmitDone(sc, Nothing, False)
     End Sub
@@ -571,33 +483,16 @@ Partial Public Class Session
             For Each s As ValueExpression In DirectCast(spec.ExecutableEntity, ExecutableStringList).Strings
                 text.Append(EvalString(s, sc))
             Next
-            Dim child As New Scope(sc.Emit) With {.InProc = True, .Depth = sc.Depth + 1}
-            Dim saveNoCount As Boolean = NoCount
-            Dim saveDb As String = mDatabase
-            RunText(text.ToString(), child)
-            NoCount = saveNoCount
-            If Not String.Equals(saveDb, mDatabase, StringComparison.Ordinal) Then
-                sc.Emit(New DatabaseChangedItem With {.NewDatabase = saveDb, .OldDatabase = mDatabase})
-                mDatabase = saveDb
-            End If
+            RunText(text.ToString(), New Scope(sc.Emit) With {.InProc = True})
             Return
         End If
         Dim epr As ExecutableProcedureReference = DirectCast(spec.ExecutableEntity, ExecutableProcedureReference)
-        Dim name As String
-        If epr.ProcedureReference.ProcedureVariable IsNot Nothing Then
-            name = ProcBaseName(EvalString(epr.ProcedureReference.ProcedureVariable, sc))
-        Else
-            name = epr.ProcedureReference.ProcedureReference.Name.BaseIdentifier.Value
-        End If
+        Dim name As String = epr.ProcedureReference.ProcedureReference.Name.BaseIdentifier.Value
         Dim args As New List(Of ProcArg)
         For Each ep As ExecuteParameter In epr.Parameters
             Dim a As New ProcArg With {.Name = If(ep.Variable IsNot Nothing, ep.Variable.Name, Nothing), .IsOutput = ep.IsOutput}
             If TypeOf ep.ParameterValue Is DefaultLiteral Then
                 a.UseDefault = True
-            ElseIf TypeOf ep.ParameterValue Is ColumnReferenceExpression Then
-                ' EXEC p abc: a bare word is a string.
-                Dim ids As IList(Of Identifier) = DirectCast(ep.ParameterValue, ColumnReferenceExpression).MultiPartIdentifier.Identifiers
-                a.Value = ids(ids.Count - 1).Value
             Else
                 Dim t As TypeInfo = Nothing
                 a.Value = Eval(ep.ParameterValue, sc, t)
@@ -606,12 +501,7 @@ Partial Public Class Session
             End If
             args.Add(a)
         Next
-        Dim status As Integer = 0
-        If String.Equals(name, "sp_executesql", StringComparison.OrdinalIgnoreCase) Then
-            SpExecuteSql(args, sc)
-        Else
-            status = CallProc(name, args, sc)
-        End If
+        Dim status As Integer = CallProc(name, args, sc)
         For Each a As ProcArg In args
             If a.OutVariable IsNot Nothing AndAlso a.ResultType IsNot Nothing Then Assign(sc, a.OutVariable, a.Result, a.ResultType)
         Next
@@ -623,8 +513,7 @@ Partial Public Class Session
         Dim p As ProcInfo = CurrentDb.FindProc(name)
         If p Is Nothing Then Throw New TsqlError(2812, "Could not find stored procedure '" & name & "'.")
         Dim body As ProcedureStatementBody = p.Body
-        Dim sc As New Scope(caller.Emit) With {.InProc = True, .ProcName = p.Name, .Depth = caller.Depth + 1}
-        If sc.Depth > 32 Then Throw New TsqlError(217, "Maximum stored procedure, function, trigger, or view nesting level exceeded (limit 32).")
+        Dim sc As New Scope(caller.Emit) With {.InProc = True, .ProcName = p.Name}
         Dim bound As New Dictionary(Of String, ProcArg)(StringComparer.OrdinalIgnoreCase)
         For i As Integer = 0 To args.Count - 1
             Dim a As ProcArg = args(i)
@@ -661,9 +550,7 @@ Partial Public Class Session
             End If
             sc.Vars(pname) = v
         Next
-        Dim saveNoCount As Boolean = NoCount
-        If body.StatementList IsNot Nothing Then ExecList(body.StatementList.Statements, sc)
-        NoCount = saveNoCount
+        ExecList(body.StatementList.Statements, sc)
         For Each a As ProcArg In args
             If a.IsOutput Then
                 Dim v As Variable = sc.Vars(a.Formal)
@@ -677,10 +564,9 @@ Partial Public Class Session
 
     ''' <summary>sp_executesql: @stmt, the declaration of its parameters, then their values.</summary>
     Private Sub SpExecuteSql(ByVal args As List(Of ProcArg), ByVal caller As Scope)
-        If args.Count = 0 OrElse IsNull(args(0).Value) Then Throw New TsqlError(201, "Procedure or function 'sp_executesql' expects parameter '@statement', which was not supplied.")
         Dim stmt As String = CStr(Cast(args(0).Value, args(0).Type, New TypeInfo("nvarchar", -1)))
         Dim decl As String = If(args.Count > 1 AndAlso Not IsNull(args(1).Value), CStr(Cast(args(1).Value, args(1).Type, New TypeInfo("nvarchar", -1))), "")
-        Dim sc As New Scope(caller.Emit) With {.InProc = True, .Depth = caller.Depth + 1}
+        Dim sc As New Scope(caller.Emit) With {.InProc = True}
         Dim declared As New List(Of Variable)
         If decl.Trim().Length > 0 Then
             Dim script As TSqlScript = SqlParsing.Parse("DECLARE " & Regex.Replace(decl, "\b(OUTPUT|OUT)\b", "", RegexOptions.IgnoreCase))
@@ -693,13 +579,7 @@ Partial Public Class Session
         Dim supplied As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
         For i As Integer = 2 To args.Count - 1
             Dim a As ProcArg = args(i)
-            Dim v As Variable = Nothing
-            If a.Name Is Nothing Then
-                If i - 2 >= declared.Count Then Throw New TsqlError(8144, "Procedure or function sp_executesql has too many arguments specified.")
-                v = declared(i - 2)
-            ElseIf Not sc.Vars.TryGetValue(a.Name, v) Then
-                Throw New TsqlError(8145, a.Name & " is not a parameter for procedure sp_executesql.")
-            End If
+            Dim v As Variable = sc.Vars(a.Name)
             a.Formal = v.Name
             If a.UseDefault Then Continue For
             v.Value = Cast(a.Value, a.Type, v.Type)
@@ -710,9 +590,7 @@ Partial Public Class Session
                 Throw New TsqlError(8178, "The parameterized query '(" & decl & ")" & stmt & "' expects the parameter '" & v.Name & "', which was not supplied.")
             End If
         Next
-        Dim saveNoCount As Boolean = NoCount
         RunText(stmt, sc)
-        NoCount = saveNoCount
         For Each a As ProcArg In args
             If a.IsOutput AndAlso a.Formal IsNot Nothing Then
                 a.Result = sc.Vars(a.Formal).Value

@@ -1,3 +1,4 @@
+' Part of the SQL Server stand-in (see Program.vb), not SQL Server.
 ' SQL Server types as the engine keeps them, and the conversions between them.
 '
 ' Values travel through the engine in their storage form, the form SQLite holds: Long for the
@@ -319,36 +320,12 @@ Friend Module Conv
         Return text
     End Function
 
-    ''' <summary>A stored date as text in one of CONVERT's styles (0 = mon dd yyyy hh:miAM).</summary>
-    Public Function FormatDate(ByVal d As Date, ByVal style As Integer) As String
+    ''' <summary>A stored date as text in CONVERT's style 0 (mon dd yyyy hh:miAM).</summary>
+    Public Function FormatDate(ByVal d As Date) As String
         Dim hour12 As Integer = d.Hour Mod 12
         If hour12 = 0 Then hour12 = 12
         Dim ampm As String = If(d.Hour < 12, "AM", "PM")
         Dim mon As String = MonthNames(d.Month - 1)
-        Select Case style
-            Case 1 : Return d.ToString("MM/dd/yy", Inv)
-            Case 101 : Return d.ToString("MM/dd/yyyy", Inv)
-            Case 3 : Return d.ToString("dd/MM/yy", Inv)
-            Case 103 : Return d.ToString("dd/MM/yyyy", Inv)
-            Case 4 : Return d.ToString("dd.MM.yy", Inv)
-            Case 104 : Return d.ToString("dd.MM.yyyy", Inv)
-            Case 5 : Return d.ToString("dd-MM-yy", Inv)
-            Case 105 : Return d.ToString("dd-MM-yyyy", Inv)
-            Case 8, 108 : Return d.ToString("HH:mm:ss", Inv)
-            Case 9, 109
-                Return mon & " " & d.Day.ToString(Inv).PadLeft(2) & " " & d.Year.ToString(Inv) & " " & hour12.ToString(Inv).PadLeft(2) & ":" & d.ToString("mm:ss:fff", Inv) & ampm
-            Case 10 : Return d.ToString("MM-dd-yy", Inv)
-            Case 110 : Return d.ToString("MM-dd-yyyy", Inv)
-            Case 11 : Return d.ToString("yy/MM/dd", Inv)
-            Case 111 : Return d.ToString("yyyy/MM/dd", Inv)
-            Case 12 : Return d.ToString("yyMMdd", Inv)
-            Case 112 : Return d.ToString("yyyyMMdd", Inv)
-            Case 13, 113 : Return d.ToString("dd ", Inv) & mon & d.ToString(" yyyy HH:mm:ss:fff", Inv)
-            Case 20, 120 : Return d.ToString("yyyy-MM-dd HH:mm:ss", Inv)
-            Case 21, 121 : Return d.ToString("yyyy-MM-dd HH:mm:ss.fff", Inv)
-            Case 23 : Return d.ToString("yyyy-MM-dd", Inv)
-            Case 126 : Return d.ToString("yyyy-MM-ddTHH:mm:ss.fff", Inv)
-        End Select
         Return mon & " " & d.Day.ToString(Inv).PadLeft(2) & " " & d.Year.ToString(Inv) & " " & hour12.ToString(Inv).PadLeft(2) & ":" & d.ToString("mm", Inv) & ampm
     End Function
 
@@ -357,7 +334,7 @@ Friend Module Conv
     End Function
 
     ''' <summary>CAST/CONVERT and implicit conversion of a storage value from src to dst.</summary>
-    Public Function Cast(ByVal v As Object, ByVal src As TypeInfo, ByVal dst As TypeInfo, Optional ByVal style As Integer = 0) As Object
+    Public Function Cast(ByVal v As Object, ByVal src As TypeInfo, ByVal dst As TypeInfo) As Object
         If IsNull(v) Then Return DBNull.Value
         If TypeOf v Is Integer Then v = CLng(CInt(v))
         If TypeOf v Is Byte() Then Return v
@@ -435,7 +412,7 @@ Friend Module Conv
                 text = FloatToText(d)
             End If
         ElseIf src.IsDate Then
-            text = FormatDate(ParseStored(CStr(v)), style)
+            text = FormatDate(ParseStored(CStr(v)))
         Else
             text = CStr(v)
         End If

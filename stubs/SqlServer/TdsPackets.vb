@@ -1,3 +1,4 @@
+' Part of the SQL Server stand-in (see Program.vb), not SQL Server.
 ' TDS packets: a message from the client is one or more packets of an 8-byte header
 ' (type, status, big-endian length, SPID, packet id, window) and a payload; the last one
 ' carries the end-of-message status bit.
@@ -7,7 +8,6 @@ Friend Module TdsPacketType
     Public Const Rpc As Byte = 3
     Public Const Reply As Byte = 4
     Public Const Attention As Byte = 6
-    Public Const TransactionManager As Byte = 14
     Public Const Login7 As Byte = 16
     Public Const PreLogin As Byte = 18
 

@@ -1,3 +1,4 @@
+' Part of the SQL Server stand-in (see Program.vb), not SQL Server.
 ' Reading what the client sends: LOGIN7, SQL batches and RPC requests (TDS 7.2 and later, which
 ' open with ALL_HEADERS), with the parameter types SqlClient uses.
 

@@ -1,3 +1,4 @@
+' Part of the SQL Server stand-in (see Program.vb), not SQL Server.
 ' The TDS listener: one thread per client connection, each with its own engine session.
 Imports System.Net
 Imports System.Net.Sockets
@@ -62,11 +63,6 @@ Friend Class TdsConnection
                         ' The client sends it only after it has the reply to the request it cancels.
                         Dim w As New TdsTokenWriter
                         w.Done(TokenDone, DoneAttention, 0, 0)
-                        packets.WriteMessage(Reply, w.ToArray())
-                    Case Else
-                        Dim w As New TdsTokenWriter
-                        w.Message(TokenError, 50000, 1, 16, "The stand-in does not support TDS request type " & message.Type & ".", "", 1)
-                        w.Done(TokenDone, DoneError, 0, 0)
                         packets.WriteMessage(Reply, w.ToArray())
                 End Select
             Loop

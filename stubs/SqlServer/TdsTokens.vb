@@ -1,3 +1,4 @@
+' Part of the SQL Server stand-in (see Program.vb), not SQL Server.
 ' The token stream of a server reply (TDS 7.2 and later): LOGINACK, ENVCHANGE, COLMETADATA, ROW,
 ' DONE/DONEPROC/DONEINPROC, ERROR, INFO, RETURNSTATUS and RETURNVALUE, with the data types the
 ' stand-in sends.
@@ -79,12 +80,6 @@ Friend Class TdsTokenWriter
     Private Sub WriteBVarChar(s As String)
         If s Is Nothing Then s = ""
         w.Write(CByte(s.Length))
-        w.Write(Encoding.Unicode.GetBytes(s))
-    End Sub
-
-    Private Sub WriteUsVarChar(s As String)
-        If s Is Nothing Then s = ""
-        w.Write(CUShort(s.Length))
         w.Write(Encoding.Unicode.GetBytes(s))
     End Sub
 

@@ -1,3 +1,4 @@
+' Part of the SQL Server stand-in (see Program.vb), not SQL Server.
 ' Turns the parsed T-SQL of one statement into SQL for SQLite, typing every expression as SQL
 ' Server would. Variables become SQLite parameters holding their current values.
 
@@ -85,34 +86,12 @@ Friend Class Translator
     ' Queries
     ' ----------------------------------------------------------------------------------------
 
-    Public Function Query(ByVal qe As QueryExpression, ByVal parent As QueryScope, Optional ByVal allowAssign As Boolean = False) As QueryOut
-        If TypeOf qe Is QuerySpecification Then Return Spec(DirectCast(qe, QuerySpecification), parent, allowAssign)
-        If TypeOf qe Is QueryParenthesisExpression Then
-            Dim inner As QueryOut = Query(DirectCast(qe, QueryParenthesisExpression).QueryExpression, parent)
-            If qe.OrderByClause IsNot Nothing Then inner.Sql = "SELECT * FROM (" & inner.Sql & ")" & OrderBy(qe.OrderByClause, Nothing, inner.Columns)
-            Return inner
-        End If
-        If TypeOf qe Is BinaryQueryExpression Then
-            Dim bq As BinaryQueryExpression = DirectCast(qe, BinaryQueryExpression)
-            Dim a As QueryOut = Query(bq.FirstQueryExpression, parent)
-            Dim b As QueryOut = Query(bq.SecondQueryExpression, parent)
-            If a.Columns.Count <> b.Columns.Count Then Throw New TsqlError(205, "All queries combined using a UNION, INTERSECT or EXCEPT operator must have an equal number of expressions in their target lists.")
-            Dim op As String = "UNION"
-            If bq.BinaryQueryExpressionType = BinaryQueryExpressionType.Except Then op = "EXCEPT"
-            If bq.BinaryQueryExpressionType = BinaryQueryExpressionType.Intersect Then op = "INTERSECT"
-            If bq.All Then op &= " ALL"
-            Dim out As New QueryOut
-            For i As Integer = 0 To a.Columns.Count - 1
-                out.Columns.Add(New OutColumn With {.Name = a.Columns(i).Name, .Type = TypeInfo.Higher(a.Columns(i).Type, b.Columns(i).Type)})
-            Next
-            out.Sql = "SELECT * FROM (" & a.Sql & ") " & op & " SELECT * FROM (" & b.Sql & ")"
-            If bq.OrderByClause IsNot Nothing Then out.Sql &= OrderBy(bq.OrderByClause, Nothing, out.Columns)
-            Return out
-        End If
+    Public Function Query(ByVal qe As QueryExpression, ByVal parent As QueryScope) As QueryOut
+        If TypeOf qe Is QuerySpecification Then Return Spec(DirectCast(qe, QuerySpecification), parent)
         Throw Unsupported(qe.GetType().Name)
     End Function
 
-    Private Function Spec(ByVal q As QuerySpecification, ByVal parent As QueryScope, ByVal allowAssign As Boolean) As QueryOut
+    Private Function Spec(ByVal q As QuerySpecification, ByVal parent As QueryScope) As QueryOut
         Dim qs As New QueryScope(parent)
         Dim sql As New StringBuilder("SELECT ")
         Dim fromSql As String = Nothing
@@ -123,10 +102,8 @@ Friend Class Translator
             Next
             fromSql = String.Join(", ", parts)
         End If
-        If q.UniqueRowFilter = UniqueRowFilter.Distinct Then sql.Append("DISTINCT ")
         Dim out As New QueryOut
         Dim items As New List(Of String)
-        Dim assigns As Integer = 0
         For Each el As SelectElement In q.SelectElements
             If TypeOf el Is SelectStarExpression Then
                 Dim star As SelectStarExpression = DirectCast(el, SelectStarExpression)
@@ -157,30 +134,19 @@ Friend Class Translator
                 out.Columns.Add(New OutColumn With {.Name = name, .Type = te.Type, .Nullable = te.Nullable})
             ElseIf TypeOf el Is SelectSetVariable Then
                 Dim sv As SelectSetVariable = DirectCast(el, SelectSetVariable)
-                If Not allowAssign Then Throw New TsqlError(141, "A SELECT statement that assigns a value to a variable must not be combined with data-retrieval operations.")
-                Dim te As TExpr
-                If sv.AssignmentKind = AssignmentKind.Equals Then
-                    te = Expr(sv.Expression, qs)
-                Else
-                    te = Compound(sv.Variable, sv.AssignmentKind, sv.Expression, qs)
-                End If
+                Dim te As TExpr = Expr(sv.Expression, qs)
                 items.Add(te.Sql)
                 out.Columns.Add(New OutColumn With {.Name = "", .Type = te.Type, .Variable = sv.Variable.Name})
-                assigns += 1
             Else
                 Throw Unsupported(el.GetType().Name)
             End If
         Next
-        If assigns > 0 AndAlso assigns <> q.SelectElements.Count Then Throw New TsqlError(141, "A SELECT statement that assigns a value to a variable must not be combined with data-retrieval operations.")
         For i As Integer = 0 To items.Count - 1
             If i > 0 Then sql.Append(", ")
             sql.Append(items(i)).Append(" AS c").Append(i.ToString(Inv))
         Next
         If fromSql IsNot Nothing Then sql.Append(" FROM ").Append(fromSql)
-        If q.WhereClause IsNot Nothing Then
-            If q.WhereClause.Cursor IsNot Nothing Then Throw Unsupported("cursors")
-            sql.Append(" WHERE ").Append(Bool(q.WhereClause.SearchCondition, qs))
-        End If
+        If q.WhereClause IsNot Nothing Then sql.Append(" WHERE ").Append(Bool(q.WhereClause.SearchCondition, qs))
         If q.GroupByClause IsNot Nothing Then
             Dim groups As New List(Of String)
             For Each g As GroupingSpecification In q.GroupByClause.GroupingSpecifications
@@ -190,24 +156,18 @@ Friend Class Translator
             Next
             sql.Append(" GROUP BY ").Append(String.Join(", ", groups))
         End If
-        If q.HavingClause IsNot Nothing Then sql.Append(" HAVING ").Append(Bool(q.HavingClause.SearchCondition, qs))
         If q.OrderByClause IsNot Nothing Then sql.Append(OrderBy(q.OrderByClause, qs, out.Columns))
-        If q.TopRowFilter IsNot Nothing Then
-            If q.TopRowFilter.Percent Then Throw Unsupported("TOP PERCENT")
-            sql.Append(" LIMIT ").Append(Expr(q.TopRowFilter.Expression, qs).Sql)
-        End If
+        If q.TopRowFilter IsNot Nothing Then sql.Append(" LIMIT ").Append(Expr(q.TopRowFilter.Expression, qs).Sql)
         out.Sql = sql.ToString()
         Return out
     End Function
 
-    ''' <summary>ORDER BY: a select-list alias or a position refers to the output column.</summary>
+    ''' <summary>ORDER BY: a select-list alias refers to the output column.</summary>
     Private Function OrderBy(ByVal ob As OrderByClause, ByVal qs As QueryScope, ByVal columns As List(Of OutColumn)) As String
         Dim terms As New List(Of String)
         For Each o As ExpressionWithSortOrder In ob.OrderByElements
             Dim term As String = Nothing
-            If TypeOf o.Expression Is IntegerLiteral Then
-                term = DirectCast(o.Expression, IntegerLiteral).Value
-            ElseIf TypeOf o.Expression Is ColumnReferenceExpression Then
+            If TypeOf o.Expression Is ColumnReferenceExpression Then
                 Dim cr As ColumnReferenceExpression = DirectCast(o.Expression, ColumnReferenceExpression)
                 If cr.MultiPartIdentifier IsNot Nothing AndAlso cr.MultiPartIdentifier.Identifiers.Count = 1 Then
                     For i As Integer = 0 To columns.Count - 1
@@ -219,7 +179,6 @@ Friend Class Translator
                 End If
             End If
             If term Is Nothing Then
-                If qs Is Nothing Then Throw New TsqlError(104, "ORDER BY items must appear in the select list if the statement contains a UNION, INTERSECT or EXCEPT operator.")
                 Dim te As TExpr = Expr(o.Expression, qs)
                 term = If(te.Type.IsString, "(" & te.Sql & ") COLLATE CI", te.Sql)
             End If
@@ -254,33 +213,8 @@ Friend Class Translator
             Dim j As QualifiedJoin = DirectCast(t, QualifiedJoin)
             Dim l As String = TableRef(j.FirstTableReference, qs)
             Dim r As String = TableRef(j.SecondTableReference, qs)
-            Dim kind As String = "JOIN"
-            Select Case j.QualifiedJoinType
-                Case QualifiedJoinType.LeftOuter : kind = "LEFT JOIN"
-                Case QualifiedJoinType.RightOuter : kind = "RIGHT JOIN"
-                Case QualifiedJoinType.FullOuter : kind = "FULL JOIN"
-            End Select
+            Dim kind As String = If(j.QualifiedJoinType = QualifiedJoinType.LeftOuter, "LEFT JOIN", "JOIN")
             Return l & " " & kind & " " & r & " ON " & Bool(j.SearchCondition, qs)
-        End If
-        If TypeOf t Is UnqualifiedJoin Then
-            Dim j As UnqualifiedJoin = DirectCast(t, UnqualifiedJoin)
-            If j.UnqualifiedJoinType <> UnqualifiedJoinType.CrossJoin Then Throw Unsupported("APPLY")
-            Return TableRef(j.FirstTableReference, qs) & " CROSS JOIN " & TableRef(j.SecondTableReference, qs)
-        End If
-        If TypeOf t Is JoinParenthesisTableReference Then
-            Return "(" & TableRef(DirectCast(t, JoinParenthesisTableReference).Join, qs) & ")"
-        End If
-        If TypeOf t Is QueryDerivedTable Then
-            Dim qd As QueryDerivedTable = DirectCast(t, QueryDerivedTable)
-            Dim inner As QueryOut = Query(qd.QueryExpression, qs.Parent)
-            Dim [alias] As String = NextAlias()
-            Dim cols As New List(Of ColumnDef)
-            For i As Integer = 0 To inner.Columns.Count - 1
-                Dim name As String = If(i < qd.Columns.Count, qd.Columns(i).Value, inner.Columns(i).Name)
-                cols.Add(New ColumnDef With {.Name = name, .SqlName = "c" & i.ToString(Inv), .Type = inner.Columns(i).Type, .Nullable = inner.Columns(i).Nullable})
-            Next
-            qs.Sources.Add(New SourceInfo With {.ExposedName = qd.Alias.Value, .Qualifier = [alias], .Columns = cols})
-            Return "(" & inner.Sql & ") AS " & [alias]
         End If
         Throw Unsupported(t.GetType().Name)
     End Function
@@ -362,16 +296,6 @@ Friend Class Translator
         Return table
     End Function
 
-    Private Function DefaultSql(ByVal c As ColumnDef) As String
-        If c.DefaultText Is Nothing Then Return "NULL"
-        If c.DefaultExpression Is Nothing Then
-            Dim s As TSqlScript = SqlParsing.Parse("SELECT " & c.DefaultText)
-            Dim q As QuerySpecification = DirectCast(DirectCast(s.Batches(0).Statements(0), SelectStatement).QueryExpression, QuerySpecification)
-            c.DefaultExpression = DirectCast(q.SelectElements(0), SelectScalarExpression).Expression
-        End If
-        Return CastTo(Expr(c.DefaultExpression, Nothing), c.Type).Sql
-    End Function
-
     Public Function InsertSql(ByVal ins As InsertSpecification, ByVal table As TableInfo) As String
         Dim cols As New List(Of ColumnDef)
         Dim explicitList As Boolean = ins.Columns.Count > 0
@@ -387,67 +311,22 @@ Friend Class Translator
                 If Not c.Identity Then cols.Add(c)
             Next
         End If
-        Dim rest As New List(Of ColumnDef)
-        For Each c As ColumnDef In table.Columns
-            If Not cols.Contains(c) AndAlso c.DefaultText IsNot Nothing Then rest.Add(c)
-        Next
         Dim names As New List(Of String)
         For Each c As ColumnDef In cols
             names.Add(c.SqlName)
         Next
-        For Each c As ColumnDef In rest
-            names.Add(c.SqlName)
-        Next
         Dim head As String = "INSERT INTO " & Quote(table.Name) & " (" & String.Join(", ", names) & ")"
-        If TypeOf ins.InsertSource Is ValuesInsertSource Then
-            Dim vs As ValuesInsertSource = DirectCast(ins.InsertSource, ValuesInsertSource)
-            If vs.IsDefaultValues Then
-                If rest.Count = 0 Then Return "INSERT INTO " & Quote(table.Name) & " DEFAULT VALUES"
-                Dim defaults As New List(Of String)
-                For Each c As ColumnDef In rest
-                    defaults.Add(DefaultSql(c))
-                Next
-                Return "INSERT INTO " & Quote(table.Name) & " (" & String.Join(", ", rest.Select(Function(c) c.SqlName)) & ") VALUES (" & String.Join(", ", defaults) & ")"
-            End If
-            Dim rows As New List(Of String)
-            For Each rv As RowValue In vs.RowValues
-                If rv.ColumnValues.Count <> cols.Count Then
-                    If Not explicitList Then Throw New TsqlError(213, "Column name or number of supplied values does not match table definition.")
-                    If rv.ColumnValues.Count < cols.Count Then Throw New TsqlError(109, "There are more columns in the INSERT statement than values specified in the VALUES clause. The number of values in the VALUES clause must match the number of columns specified in the INSERT statement.")
-                    Throw New TsqlError(110, "There are fewer columns in the INSERT statement than values specified in the VALUES clause. The number of values in the VALUES clause must match the number of columns specified in the INSERT statement.")
-                End If
-                Dim values As New List(Of String)
-                For i As Integer = 0 To cols.Count - 1
-                    If TypeOf rv.ColumnValues(i) Is DefaultLiteral Then
-                        values.Add(DefaultSql(cols(i)))
-                    Else
-                        values.Add(CastTo(Expr(rv.ColumnValues(i), Nothing), cols(i).Type).Sql)
-                    End If
-                Next
-                For Each c As ColumnDef In rest
-                    values.Add(DefaultSql(c))
-                Next
-                rows.Add("(" & String.Join(", ", values) & ")")
-            Next
-            Return head & " VALUES " & String.Join(", ", rows)
-        End If
-        If TypeOf ins.InsertSource Is SelectInsertSource Then
-            Dim qo As QueryOut = Query(DirectCast(ins.InsertSource, SelectInsertSource).Select, Nothing)
-            If qo.Columns.Count <> cols.Count Then
-                If Not explicitList Then Throw New TsqlError(213, "Column name or number of supplied values does not match table definition.")
-                If qo.Columns.Count < cols.Count Then Throw New TsqlError(120, "The select list for the INSERT statement contains fewer items than the insert list. The number of SELECT values must match the number of INSERT columns.")
-                Throw New TsqlError(121, "The select list for the INSERT statement contains more items than the insert list. The number of SELECT values must match the number of INSERT columns.")
-            End If
+        Dim vs As ValuesInsertSource = DirectCast(ins.InsertSource, ValuesInsertSource)
+        Dim rows As New List(Of String)
+        For Each rv As RowValue In vs.RowValues
+            If rv.ColumnValues.Count <> cols.Count Then Throw New TsqlError(213, "Column name or number of supplied values does not match table definition.")
             Dim values As New List(Of String)
             For i As Integer = 0 To cols.Count - 1
-                values.Add(CastTo(New TExpr("q.c" & i.ToString(Inv), qo.Columns(i).Type), cols(i).Type).Sql)
+                values.Add(CastTo(Expr(rv.ColumnValues(i), Nothing), cols(i).Type).Sql)
             Next
-            For Each c As ColumnDef In rest
-                values.Add(DefaultSql(c))
-            Next
-            Return head & " SELECT " & String.Join(", ", values) & " FROM (" & qo.Sql & ") AS q"
-        End If
-        Throw Unsupported("INSERT ... EXEC")
+            rows.Add("(" & String.Join(", ", values) & ")")
+        Next
+        Return head & " VALUES " & String.Join(", ", rows)
     End Function
 
     Private Function SingleTableScope(ByVal table As TableInfo) As QueryScope
@@ -458,38 +337,24 @@ Friend Class Translator
 
     Private Function WhereSql(ByVal w As WhereClause, ByVal qs As QueryScope) As String
         If w Is Nothing Then Return ""
-        If w.Cursor IsNot Nothing Then Throw Unsupported("cursors")
         Return " WHERE " & Bool(w.SearchCondition, qs)
     End Function
 
     Public Function UpdateSql(ByVal upd As UpdateSpecification, ByVal table As TableInfo) As String
-        If upd.FromClause IsNot Nothing Then Throw Unsupported("UPDATE ... FROM")
-        If upd.TopRowFilter IsNot Nothing Then Throw Unsupported("UPDATE TOP")
         Dim qs As QueryScope = SingleTableScope(table)
         Dim sets As New List(Of String)
         For Each clause As SetClause In upd.SetClauses
-            Dim asc As AssignmentSetClause = TryCast(clause, AssignmentSetClause)
-            If asc Is Nothing OrElse asc.Column Is Nothing Then Throw Unsupported("this SET clause")
+            Dim asc As AssignmentSetClause = DirectCast(clause, AssignmentSetClause)
             Dim ids As IList(Of Identifier) = asc.Column.MultiPartIdentifier.Identifiers
             Dim c As ColumnDef = table.FindColumn(ids(ids.Count - 1).Value)
             If c Is Nothing Then Throw New TsqlError(207, "Invalid column name '" & ids(ids.Count - 1).Value & "'.")
-            If c.Identity Then Throw New TsqlError(8102, "Cannot update identity column '" & c.Name & "'.")
-            Dim value As String
-            If TypeOf asc.NewValue Is DefaultLiteral Then
-                value = DefaultSql(c)
-            ElseIf asc.AssignmentKind = AssignmentKind.Equals Then
-                value = CastTo(Expr(asc.NewValue, qs), c.Type).Sql
-            Else
-                value = CastTo(Compound(asc.Column, asc.AssignmentKind, asc.NewValue, qs), c.Type).Sql
-            End If
+            Dim value As String = CastTo(Expr(asc.NewValue, qs), c.Type).Sql
             sets.Add(c.SqlName & " = " & value)
         Next
         Return "UPDATE " & Quote(table.Name) & " SET " & String.Join(", ", sets) & WhereSql(upd.WhereClause, qs)
     End Function
 
     Public Function DeleteSql(ByVal del As DeleteSpecification, ByVal table As TableInfo) As String
-        If del.FromClause IsNot Nothing Then Throw Unsupported("DELETE ... FROM ... FROM")
-        If del.TopRowFilter IsNot Nothing Then Throw Unsupported("DELETE TOP")
         Return "DELETE FROM " & Quote(table.Name) & WhereSql(del.WhereClause, SingleTableScope(table))
     End Function
 
@@ -502,11 +367,11 @@ Friend Class Translator
     End Function
 
     ''' <summary>CAST/CONVERT, and the implicit conversion of a value into a column or variable type.</summary>
-    Public Function CastTo(ByVal te As TExpr, ByVal t As TypeInfo, Optional ByVal style As Integer = 0) As TExpr
+    Public Function CastTo(ByVal te As TExpr, ByVal t As TypeInfo) As TExpr
         If te.IsNullLiteral Then Return New TExpr("NULL", t) With {.IsNullLiteral = True}
-        If style = 0 AndAlso NoCastNeeded(te.Type, t) Then Return New TExpr(te.Sql, t, te.Nullable)
+        If NoCastNeeded(te.Type, t) Then Return New TExpr(te.Sql, t, te.Nullable)
         Return New TExpr("ts_cast(" & te.Sql & ", '" & t.Name & "', " & t.Length.ToString(Inv) & ", " & t.Scale.ToString(Inv) & ", '" &
-            te.Type.Name & "', " & te.Type.Scale.ToString(Inv) & ", " & style.ToString(Inv) & ")", t, te.Nullable)
+            te.Type.Name & "', " & te.Type.Scale.ToString(Inv) & ")", t, te.Nullable)
     End Function
 
     Private Shared Function NoCastNeeded(ByVal s As TypeInfo, ByVal d As TypeInfo) As Boolean
@@ -534,7 +399,7 @@ Friend Class Translator
         End If
     End Sub
 
-    ''' <summary>Converts a branch of CASE/COALESCE to the result type when its family differs.</summary>
+    ''' <summary>Converts a branch of CASE to the result type when its family differs.</summary>
     Private Function ToFamily(ByVal te As TExpr, ByVal t As TypeInfo) As TExpr
         If te.IsNullLiteral Then Return te
         If te.Type.IsString = t.IsString AndAlso te.Type.IsDate = t.IsDate Then Return te
@@ -575,20 +440,8 @@ Friend Class Translator
             Case TypeOf e Is IntegerLiteral
                 Dim text As String = DirectCast(e, IntegerLiteral).Value
                 Dim n As Long
-                If Long.TryParse(text, NumberStyles.None, Inv, n) Then
-                    Return New TExpr(n.ToString(Inv), If(n <= Integer.MaxValue, TypeInfo.Int, TypeInfo.BigInt), False)
-                End If
-                Return New TExpr(text, New TypeInfo("numeric", 0, 38, 0), False)
-            Case TypeOf e Is NumericLiteral
-                Dim text As String = DirectCast(e, NumericLiteral).Value
-                Dim dot As Integer = text.IndexOf("."c)
-                Dim scale As Integer = If(dot < 0, 0, text.Length - dot - 1)
-                Return New TExpr(If(dot < 0, text & ".0", text), New TypeInfo("numeric", 0, Math.Max(1, text.Replace(".", "").Length), scale), False)
-            Case TypeOf e Is RealLiteral
-                Return New TExpr(Double.Parse(DirectCast(e, RealLiteral).Value, Inv).ToString("E17", Inv), TypeInfo.Float, False)
-            Case TypeOf e Is MoneyLiteral
-                Dim text As String = System.Text.RegularExpressions.Regex.Replace(DirectCast(e, MoneyLiteral).Value, "[^0-9.\-]", "")
-                Return New TExpr(Double.Parse(text, Inv).ToString("E17", Inv), New TypeInfo("money", 0, 19, 4), False)
+                Long.TryParse(text, NumberStyles.None, Inv, n)
+                Return New TExpr(n.ToString(Inv), TypeInfo.Int, False)
             Case TypeOf e Is StringLiteral
                 Dim s As String = DirectCast(e, StringLiteral).Value
                 Return New TExpr(Literal(s), TypeInfo.NVarChar(Math.Max(1, s.Length)), False)
@@ -601,38 +454,16 @@ Friend Class Translator
             Case TypeOf e Is ParenthesisExpression
                 Dim inner As TExpr = Expr(DirectCast(e, ParenthesisExpression).Expression, qs)
                 Return New TExpr("(" & inner.Sql & ")", inner.Type, inner.Nullable) With {.IsNullLiteral = inner.IsNullLiteral}
-            Case TypeOf e Is UnaryExpression
-                Dim u As UnaryExpression = DirectCast(e, UnaryExpression)
-                Dim inner As TExpr = Expr(u.Expression, qs)
-                If inner.Type.IsString AndAlso Not inner.IsNullLiteral Then inner = CastTo(inner, TypeInfo.Float)
-                Select Case u.UnaryExpressionType
-                    Case UnaryExpressionType.Negative : Return New TExpr("(-" & inner.Sql & ")", inner.Type, inner.Nullable)
-                    Case UnaryExpressionType.BitwiseNot : Return New TExpr("(~" & inner.Sql & ")", inner.Type, inner.Nullable)
-                End Select
-                Return inner
             Case TypeOf e Is BinaryExpression
                 Return Binary(DirectCast(e, BinaryExpression), qs)
             Case TypeOf e Is FunctionCall
                 Return FunctionCall(DirectCast(e, FunctionCall), qs)
-            Case TypeOf e Is LeftFunctionCall
-                Dim ps As IList(Of ScalarExpression) = DirectCast(e, LeftFunctionCall).Parameters
-                Dim s As TExpr = Expr(ps(0), qs)
-                Return New TExpr("ts_left(" & s.Sql & ", " & Expr(ps(1), qs).Sql & ")", StringType(s))
-            Case TypeOf e Is RightFunctionCall
-                Dim ps As IList(Of ScalarExpression) = DirectCast(e, RightFunctionCall).Parameters
-                Dim s As TExpr = Expr(ps(0), qs)
-                Return New TExpr("ts_right(" & s.Sql & ", " & Expr(ps(1), qs).Sql & ")", StringType(s))
             Case TypeOf e Is CastCall
                 Dim c As CastCall = DirectCast(e, CastCall)
                 Return CastTo(Expr(c.Parameter, qs), TypeInfo.FromDataType(c.DataType, 30))
             Case TypeOf e Is ConvertCall
                 Dim c As ConvertCall = DirectCast(e, ConvertCall)
-                Dim style As Integer = 0
-                If c.Style IsNot Nothing Then
-                    If Not TypeOf c.Style Is IntegerLiteral Then Throw Unsupported("a CONVERT style that is not a number")
-                    style = Integer.Parse(DirectCast(c.Style, IntegerLiteral).Value, Inv)
-                End If
-                Return CastTo(Expr(c.Parameter, qs), TypeInfo.FromDataType(c.DataType, 30), style)
+                Return CastTo(Expr(c.Parameter, qs), TypeInfo.FromDataType(c.DataType, 30))
             Case TypeOf e Is SearchedCaseExpression
                 Dim c As SearchedCaseExpression = DirectCast(e, SearchedCaseExpression)
                 Dim branches As New List(Of TExpr)
@@ -668,64 +499,19 @@ Friend Class Translator
                 If elseExpr IsNot Nothing Then sql.Append(" ELSE ").Append(ToFamily(elseExpr, t).Sql)
                 sql.Append(" END")
                 Return New TExpr(sql.ToString(), t)
-            Case TypeOf e Is CoalesceExpression
-                Dim list As New List(Of TExpr)
-                For Each x As ScalarExpression In DirectCast(e, CoalesceExpression).Expressions
-                    list.Add(Expr(x, qs))
-                Next
-                Dim t As TypeInfo = CommonType(list)
-                Return New TExpr("coalesce(" & String.Join(", ", list.Select(Function(x) ToFamily(x, t).Sql)) & ")", t)
-            Case TypeOf e Is NullIfExpression
-                Dim n As NullIfExpression = DirectCast(e, NullIfExpression)
-                Dim a As TExpr = Expr(n.FirstExpression, qs)
-                Dim b As TExpr = Expr(n.SecondExpression, qs)
-                Return New TExpr("CASE WHEN " & Compare(a, "=", b) & " THEN NULL ELSE " & a.Sql & " END", a.Type)
-            Case TypeOf e Is IIfCall
-                Dim c As IIfCall = DirectCast(e, IIfCall)
-                Dim a As TExpr = Expr(c.ThenExpression, qs)
-                Dim b As TExpr = Expr(c.ElseExpression, qs)
-                Dim t As TypeInfo = CommonType(New List(Of TExpr) From {a, b})
-                Return New TExpr("CASE WHEN " & Bool(c.Predicate, qs) & " THEN " & ToFamily(a, t).Sql & " ELSE " & ToFamily(b, t).Sql & " END", t)
             Case TypeOf e Is ScalarSubquery
                 Dim qo As QueryOut = Query(DirectCast(e, ScalarSubquery).QueryExpression, qs)
                 If qo.Columns.Count <> 1 Then Throw New TsqlError(116, "Only one expression can be specified in the select list when the subquery is not introduced with EXISTS.")
                 Return New TExpr("(" & qo.Sql & ")", qo.Columns(0).Type)
-            Case TypeOf e Is ParameterlessCall
-                If DirectCast(e, ParameterlessCall).ParameterlessCallType = ParameterlessCallType.CurrentTimestamp Then Return New TExpr("ts_getdate()", TypeInfo.DateTime, False)
         End Select
         Throw Unsupported("the expression " & FragmentText(e))
-    End Function
-
-    Private Shared Function StringType(ByVal s As TExpr) As TypeInfo
-        If s.Type.IsString Then Return New TypeInfo(If(s.Type.IsUnicode, "nvarchar", "varchar"), s.Type.Length)
-        Return New TypeInfo("varchar", 8000)
     End Function
 
     Private Function GlobalVariable(ByVal name As String) As TExpr
         Select Case name.ToUpperInvariant()
             Case "@@IDENTITY" : Return New TExpr(Param(If(sess.LastIdentity, CObj(DBNull.Value))), TypeInfo.Identity)
-            Case "@@ROWCOUNT" : Return New TExpr(Param(sess.RowCount), TypeInfo.Int, False)
-            Case "@@ERROR" : Return New TExpr(Param(CLng(sess.LastError)), TypeInfo.Int, False)
-            Case "@@TRANCOUNT" : Return New TExpr("0", TypeInfo.Int, False)
-            Case "@@SPID" : Return New TExpr("51", New TypeInfo("smallint"), False)
-            Case "@@SERVERNAME" : Return New TExpr(Param(Environment.MachineName), TypeInfo.SysName)
-            Case "@@VERSION" : Return New TExpr(Param("SQL Server stand-in (SQLite " & Db.Scalar("SELECT sqlite_version()").ToString() & ")"), TypeInfo.NVarChar(300))
         End Select
         Throw New TsqlError(137, "Must declare the scalar variable """ & name & """.")
-    End Function
-
-    ''' <summary>@v += x and the like, as @v = @v + x.</summary>
-    Private Function Compound(ByVal target As ScalarExpression, ByVal kind As AssignmentKind, ByVal value As ScalarExpression, ByVal qs As QueryScope) As TExpr
-        Dim be As New BinaryExpression With {.FirstExpression = target, .SecondExpression = value}
-        Select Case kind
-            Case AssignmentKind.AddEquals : be.BinaryExpressionType = BinaryExpressionType.Add
-            Case AssignmentKind.SubtractEquals : be.BinaryExpressionType = BinaryExpressionType.Subtract
-            Case AssignmentKind.MultiplyEquals : be.BinaryExpressionType = BinaryExpressionType.Multiply
-            Case AssignmentKind.DivideEquals : be.BinaryExpressionType = BinaryExpressionType.Divide
-            Case AssignmentKind.ModEquals : be.BinaryExpressionType = BinaryExpressionType.Modulo
-            Case Else : Throw Unsupported("this assignment operator")
-        End Select
-        Return Binary(be, qs)
     End Function
 
     Private Function Binary(ByVal be As BinaryExpression, ByVal qs As QueryScope) As TExpr
@@ -741,20 +527,9 @@ Friend Class Translator
                     Dim len As Integer = If(ta.Length = -1 OrElse tb.Length = -1, -1, Math.Min(limit, ta.Length + tb.Length))
                     Return New TExpr("(" & a.Sql & " || " & b.Sql & ")", New TypeInfo(If(unicode, "nvarchar", "varchar"), len))
                 End If
-                If a.Type.IsDate AndAlso Not b.Type.IsDate AndAlso Not a.IsNullLiteral Then Return New TExpr("ts_dateadd('day', " & b.Sql & ", " & a.Sql & ")", a.Type)
-                If b.Type.IsDate AndAlso Not a.Type.IsDate AndAlso Not b.IsNullLiteral Then Return New TExpr("ts_dateadd('day', " & a.Sql & ", " & b.Sql & ")", b.Type)
                 Return Arith(a, "+", b)
-            Case BinaryExpressionType.Subtract
-                If a.Type.IsDate AndAlso Not b.Type.IsDate AndAlso Not a.IsNullLiteral Then Return New TExpr("ts_dateadd('day', -(" & b.Sql & "), " & a.Sql & ")", a.Type)
-                Return Arith(a, "-", b)
             Case BinaryExpressionType.Multiply : Return Arith(a, "*", b)
             Case BinaryExpressionType.Divide : Return Arith(a, "/", b)
-            Case BinaryExpressionType.Modulo : Return Arith(a, "%", b)
-            Case BinaryExpressionType.BitwiseAnd : Return Arith(a, "&", b)
-            Case BinaryExpressionType.BitwiseOr : Return Arith(a, "|", b)
-            Case BinaryExpressionType.BitwiseXor
-                Dim o As TExpr = Arith(a, "|", b)
-                Return New TExpr("(" & o.Sql & " - (" & a.Sql & " & " & b.Sql & "))", o.Type)
         End Select
         Throw Unsupported(be.BinaryExpressionType.ToString())
     End Function
@@ -768,29 +543,13 @@ Friend Class Translator
         Else
             t = TypeInfo.Higher(a.Type, b.Type)
         End If
-        If t.IsString OrElse t.IsDate Then Throw New TsqlError(8117, "Operand data type " & t.Name & " is invalid for " & OperatorName(op) & " operator.")
         If t.Name = "bit" Then t = TypeInfo.Int
         If a.Type.IsString Then a = CastTo(a, t)
         If b.Type.IsString Then b = CastTo(b, t)
         Return New TExpr("(" & a.Sql & " " & op & " " & b.Sql & ")", t, a.Nullable OrElse b.Nullable)
     End Function
 
-    Private Shared Function OperatorName(ByVal op As String) As String
-        Select Case op
-            Case "+" : Return "add"
-            Case "-" : Return "subtract"
-            Case "*" : Return "multiply"
-            Case "/" : Return "divide"
-            Case "%" : Return "modulo"
-        End Select
-        Return "bitwise"
-    End Function
-
     Private Function UnitName(ByVal e As ScalarExpression) As String
-        If TypeOf e Is ColumnReferenceExpression Then
-            Dim ids As IList(Of Identifier) = DirectCast(e, ColumnReferenceExpression).MultiPartIdentifier.Identifiers
-            Return ids(ids.Count - 1).Value.Replace("'", "")
-        End If
         If TypeOf e Is StringLiteral Then Return DirectCast(e, StringLiteral).Value.Replace("'", "")
         Return FragmentText(e).Trim().Replace("'", "")
     End Function
@@ -802,15 +561,11 @@ Friend Class Translator
     End Function
 
     Private Function FunctionCall(ByVal fc As FunctionCall, ByVal qs As QueryScope) As TExpr
-        If fc.CallTarget IsNot Nothing Then Throw Unsupported("user-defined functions")
         Dim name As String = fc.FunctionName.Value.ToUpperInvariant()
         Dim ps As IList(Of ScalarExpression) = fc.Parameters
-        Dim distinct As String = If(fc.UniqueRowFilter = UniqueRowFilter.Distinct, "DISTINCT ", "")
         Select Case name
-            Case "GETDATE", "SYSDATETIME", "CURRENT_TIMESTAMP"
+            Case "GETDATE"
                 Return New TExpr("ts_getdate()", TypeInfo.DateTime, False)
-            Case "GETUTCDATE", "SYSUTCDATETIME"
-                Return New TExpr("ts_getutcdate()", TypeInfo.DateTime, False)
             Case "DB_NAME"
                 Return New TExpr(Param(Db.Name), TypeInfo.SysName)
             Case "SCOPE_IDENTITY"
@@ -822,66 +577,11 @@ Friend Class Translator
                 Return New TExpr("ifnull(" & a.Sql & ", " & ToFamily(b, a.Type).Sql & ")", a.Type, b.Nullable)
             Case "DATEDIFF"
                 Return New TExpr("ts_datediff('" & UnitName(ps(0)) & "', " & DateArg(ps(1), qs) & ", " & DateArg(ps(2), qs) & ")", TypeInfo.Int)
-            Case "DATEADD"
-                Return New TExpr("ts_dateadd('" & UnitName(ps(0)) & "', " & Expr(ps(1), qs).Sql & ", " & DateArg(ps(2), qs) & ")", TypeInfo.DateTime)
-            Case "DATEPART"
-                Return New TExpr("ts_datepart('" & UnitName(ps(0)) & "', " & DateArg(ps(1), qs) & ")", TypeInfo.Int)
-            Case "YEAR", "MONTH", "DAY"
-                Return New TExpr("ts_datepart('" & name.ToLowerInvariant() & "', " & DateArg(ps(0), qs) & ")", TypeInfo.Int)
-            Case "COUNT", "COUNT_BIG"
-                Dim t As TypeInfo = If(name = "COUNT", TypeInfo.Int, TypeInfo.BigInt)
-                Dim cr As ColumnReferenceExpression = TryCast(ps(0), ColumnReferenceExpression)
-                If cr IsNot Nothing AndAlso cr.ColumnType = ColumnType.Wildcard Then Return New TExpr("count(*)", t, False)
-                Return New TExpr("count(" & distinct & Collated(Expr(ps(0), qs)) & ")", t, False)
-            Case "SUM", "AVG"
+            Case "COUNT"
+                Return New TExpr("count(*)", TypeInfo.Int, False)
+            Case "MAX"
                 Dim a As TExpr = Expr(ps(0), qs)
-                Dim t As TypeInfo
-                If a.Type.IsInteger Then
-                    t = If(a.Type.Name = "bigint", TypeInfo.BigInt, TypeInfo.Int)
-                ElseIf a.Type.IsExact Then
-                    t = If(a.Type.Name.EndsWith("money"), New TypeInfo("money", 0, 19, 4), New TypeInfo("decimal", 0, 38, a.Type.Scale))
-                ElseIf a.Type.IsNumeric Then
-                    t = TypeInfo.Float
-                Else
-                    Throw New TsqlError(8117, "Operand data type " & a.Type.Name & " is invalid for " & name.ToLowerInvariant() & " operator.")
-                End If
-                Dim sql As String = name.ToLowerInvariant() & "(" & distinct & a.Sql & ")"
-                If name = "AVG" AndAlso t.IsInteger Then sql = "CAST(" & sql & " AS INTEGER)"
-                Return New TExpr(sql, t)
-            Case "MIN", "MAX"
-                Dim a As TExpr = Expr(ps(0), qs)
-                Return New TExpr(name.ToLowerInvariant() & "(" & Collated(a) & ")", a.Type)
-            Case "LEN"
-                Return New TExpr("ts_len(" & Expr(ps(0), qs).Sql & ")", TypeInfo.Int)
-            Case "UPPER", "LOWER"
-                Dim a As TExpr = Expr(ps(0), qs)
-                Return New TExpr("ts_" & name.ToLowerInvariant() & "(" & a.Sql & ")", StringType(a))
-            Case "LTRIM", "RTRIM"
-                Dim a As TExpr = Expr(ps(0), qs)
-                Return New TExpr(name.ToLowerInvariant() & "(" & a.Sql & ", ' ')", StringType(a))
-            Case "SUBSTRING"
-                Dim a As TExpr = Expr(ps(0), qs)
-                Return New TExpr("substr(" & a.Sql & ", " & Expr(ps(1), qs).Sql & ", " & Expr(ps(2), qs).Sql & ")", StringType(a))
-            Case "REPLACE"
-                Dim a As TExpr = Expr(ps(0), qs)
-                Return New TExpr("ts_replace(" & a.Sql & ", " & Expr(ps(1), qs).Sql & ", " & Expr(ps(2), qs).Sql & ")", StringType(a))
-            Case "CHARINDEX"
-                Dim args As New List(Of String)
-                For Each p As ScalarExpression In ps
-                    args.Add(Expr(p, qs).Sql)
-                Next
-                Return New TExpr("ts_charindex(" & String.Join(", ", args) & ")", TypeInfo.Int)
-            Case "ABS"
-                Dim a As TExpr = Expr(ps(0), qs)
-                Return New TExpr("abs(" & a.Sql & ")", a.Type)
-            Case "ROUND"
-                Dim a As TExpr = Expr(ps(0), qs)
-                Dim sql As String = "round(" & a.Sql & ", " & Expr(ps(1), qs).Sql & ")"
-                If a.Type.IsInteger Then sql = "CAST(" & sql & " AS INTEGER)"
-                Return New TExpr(sql, a.Type)
-            Case "FLOOR", "CEILING"
-                Dim a As TExpr = Expr(ps(0), qs)
-                Return New TExpr("ts_" & name.ToLowerInvariant() & "(" & a.Sql & ")", a.Type)
+                Return New TExpr("max(" & Collated(a) & ")", a.Type)
         End Select
         Throw New TsqlError(195, "'" & fc.FunctionName.Value & "' is not a recognized built-in function name.")
     End Function
@@ -904,11 +604,10 @@ Friend Class Translator
                 Dim op As String
                 Select Case c.ComparisonType
                     Case BooleanComparisonType.Equals : op = "="
-                    Case BooleanComparisonType.NotEqualToBrackets, BooleanComparisonType.NotEqualToExclamation : op = "<>"
+                    Case BooleanComparisonType.NotEqualToBrackets : op = "<>"
                     Case BooleanComparisonType.GreaterThan : op = ">"
                     Case BooleanComparisonType.LessThan : op = "<"
-                    Case BooleanComparisonType.GreaterThanOrEqualTo, BooleanComparisonType.NotLessThan : op = ">="
-                    Case BooleanComparisonType.LessThanOrEqualTo, BooleanComparisonType.NotGreaterThan : op = "<="
+                    Case BooleanComparisonType.GreaterThanOrEqualTo : op = ">="
                     Case Else : Throw Unsupported("the comparison " & c.ComparisonType.ToString())
                 End Select
                 Return Compare(Expr(c.FirstExpression, qs), op, Expr(c.SecondExpression, qs))
@@ -916,8 +615,6 @@ Friend Class Translator
                 Dim c As BooleanBinaryExpression = DirectCast(b, BooleanBinaryExpression)
                 Dim op As String = If(c.BinaryExpressionType = BooleanBinaryExpressionType.And, " AND ", " OR ")
                 Return "(" & Bool(c.FirstExpression, qs) & op & Bool(c.SecondExpression, qs) & ")"
-            Case TypeOf b Is BooleanNotExpression
-                Return "(NOT " & Bool(DirectCast(b, BooleanNotExpression).Expression, qs) & ")"
             Case TypeOf b Is BooleanParenthesisExpression
                 Return "(" & Bool(DirectCast(b, BooleanParenthesisExpression).Expression, qs) & ")"
             Case TypeOf b Is BooleanIsNullExpression
@@ -932,16 +629,10 @@ Friend Class Translator
                 x = ToFamily(x, t)
                 lo = ToFamily(lo, t)
                 hi = ToFamily(hi, t)
-                Dim notText As String = If(c.TernaryExpressionType = BooleanTernaryExpressionType.NotBetween, " NOT", "")
-                Return "(" & Collated(x) & notText & " BETWEEN " & lo.Sql & " AND " & hi.Sql & ")"
+                Return "(" & Collated(x) & " BETWEEN " & lo.Sql & " AND " & hi.Sql & ")"
             Case TypeOf b Is InPredicate
                 Dim c As InPredicate = DirectCast(b, InPredicate)
                 Dim x As TExpr = Expr(c.Expression, qs)
-                Dim notText As String = If(c.NotDefined, " NOT IN ", " IN ")
-                If c.Subquery IsNot Nothing Then
-                    Dim qo As QueryOut = Query(c.Subquery.QueryExpression, qs)
-                    Return "(" & Collated(x) & notText & "(" & qo.Sql & "))"
-                End If
                 Dim list As New List(Of TExpr) From {x}
                 For Each v As ScalarExpression In c.Values
                     list.Add(Expr(v, qs))
@@ -951,15 +642,7 @@ Friend Class Translator
                 For i As Integer = 1 To list.Count - 1
                     values.Add(ToFamily(list(i), t).Sql)
                 Next
-                Return "(" & Collated(ToFamily(x, t)) & notText & "(" & String.Join(", ", values) & "))"
-            Case TypeOf b Is LikePredicate
-                Dim c As LikePredicate = DirectCast(b, LikePredicate)
-                Dim sql As String = "like(" & Expr(c.SecondExpression, qs).Sql & ", " & Expr(c.FirstExpression, qs).Sql
-                If c.EscapeExpression IsNot Nothing Then sql &= ", " & Expr(c.EscapeExpression, qs).Sql
-                sql &= ")"
-                Return If(c.NotDefined, "(NOT " & sql & ")", sql)
-            Case TypeOf b Is ExistsPredicate
-                Return "EXISTS (" & Query(DirectCast(b, ExistsPredicate).Subquery.QueryExpression, qs).Sql & ")"
+                Return "(" & Collated(ToFamily(x, t)) & " IN (" & String.Join(", ", values) & "))"
         End Select
         Throw Unsupported("the condition " & FragmentText(b))
     End Function

@@ -24,26 +24,17 @@ Imports System.Reflection
     End Sub
 
     <Test> Public Sub LimitUserToNode()
-        frm = Screen.Open("frmAdvancedSecurity")
-        Tool(frm, "New")
-        Control(Of ComboBox)(frm, "cmbUsers").SelectedValue = userNo
-        Control(Of ComboBox)(frm, "cmbType").SelectedValue = 1
+        NewRule("frmAdvancedSecurity", 1)
         TypeAndLeave("txtNode", "112")
         Assert.AreEqual("العملاء", Control(Of Label)(frm, "lblAccountName").Text)
         Tool(frm, "Save")
         Assert.IsEmpty(Messages)
-        Dim rows As DataTable = Query("SELECT Type, [Value] FROM cmnAdvancedSecurity WHERE [User] = @u", "@u", userNo)
-        Assert.AreEqual(1, rows.Rows.Count)
-        Assert.AreEqual(1, rows.Rows(0)("Type"))
-        Assert.AreEqual(6, rows.Rows(0)("Value"))
+        Assert.AreEqual({"1/6"}, Rules())
     End Sub
 
     ''' <summary>H1/H2: only a node one level above the posting accounts is accepted; without one, Save is cancelled.</summary>
     <Test> Public Sub NodeMustBeAboveThePostingAccounts()
-        frm = Screen.Open("frmAdvancedSecurity")
-        Tool(frm, "New")
-        Control(Of ComboBox)(frm, "cmbUsers").SelectedValue = userNo
-        Control(Of ComboBox)(frm, "cmbType").SelectedValue = 1
+        NewRule("frmAdvancedSecurity", 1)
         ' A posting account and a level-1 node are refused after a good node, and the name goes;
         ' a number that is no account is refused too.
         For Each number As String In {"1121", "1"}
@@ -55,61 +46,43 @@ Imports System.Reflection
         Assert.AreEqual({"Invalid Account", "Invalid Account", "Invalid Account"}, Messages)
         Tool(frm, "Save")
         Assert.AreEqual("ادخل رقم الحساب الرئيس", ErrorText("er", "txtNode"))
-        Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM cmnAdvancedSecurity WHERE [User] = @u", "@u", userNo))
+        Assert.IsEmpty(Rules())
     End Sub
 
     <Test> Public Sub LimitUserToPortfolio()
-        frm = Screen.Open("frmAdvancedSecurityPA")
-        Tool(frm, "New")
-        Control(Of ComboBox)(frm, "cmbUsers").SelectedValue = userNo
-        Control(Of ComboBox)(frm, "cmbType").SelectedValue = 2
+        NewRule("frmAdvancedSecurityPA", 2)
         TypeAndLeave("txtPortfolio", "1002")
         Assert.AreEqual("محفظة سارة محمد", Control(Of Label)(frm, "lblPortfolioName").Text)
         Tool(frm, "Save")
         Assert.IsEmpty(Messages)
-        Dim rows As DataTable = Query("SELECT Type, [Value] FROM cmnAdvancedSecurity WHERE [User] = @u", "@u", userNo)
-        Assert.AreEqual(1, rows.Rows.Count)
-        Assert.AreEqual(2, rows.Rows(0)("Type"))
-        Assert.AreEqual(1002, rows.Rows(0)("Value"))
+        Assert.AreEqual({"2/1002"}, Rules())
     End Sub
 
     ''' <summary>H3: letters in the portfolio box clear the name, and Save is cancelled.</summary>
     <Test> Public Sub PortfolioMustBeANumber()
-        frm = Screen.Open("frmAdvancedSecurityPA")
-        Tool(frm, "New")
-        Control(Of ComboBox)(frm, "cmbUsers").SelectedValue = userNo
-        Control(Of ComboBox)(frm, "cmbType").SelectedValue = 4
+        NewRule("frmAdvancedSecurityPA", 4)
         TypeAndLeave("txtPortfolio", "1001")
         Assert.AreEqual("محفظة أحمد علي", Control(Of Label)(frm, "lblPortfolioName").Text)
         TypeAndLeave("txtPortfolio", "abc")
         Assert.AreEqual("", Control(Of Label)(frm, "lblPortfolioName").Text)
         Tool(frm, "Save")
         Assert.AreEqual("ادخل رقم المحفظة", ErrorText("errProv", "txtPortfolio"))
-        Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM cmnAdvancedSecurity WHERE [User] = @u", "@u", userNo))
+        Assert.IsEmpty(Rules())
         Assert.IsEmpty(Messages)
     End Sub
 
     <Test> Public Sub LimitUserToPostingAccount()
-        frm = Screen.Open("frmAdvancedSecurityST")
-        Tool(frm, "New")
-        Control(Of ComboBox)(frm, "cmbUsers").SelectedValue = userNo
-        Control(Of ComboBox)(frm, "cmbType").SelectedValue = 5
+        NewRule("frmAdvancedSecurityST", 5)
         TypeAndLeave("txtAccount", "1111")
         Assert.AreEqual("الصندوق الرئيسي", Control(Of Label)(frm, "lblAccountName").Text)
         Tool(frm, "Save")
         Assert.IsEmpty(Messages)
-        Dim rows As DataTable = Query("SELECT Type, [Value] FROM cmnAdvancedSecurity WHERE [User] = @u", "@u", userNo)
-        Assert.AreEqual(1, rows.Rows.Count)
-        Assert.AreEqual(5, rows.Rows(0)("Type"))
-        Assert.AreEqual(Scalar("SELECT Account FROM accAccounts WHERE AccountNumber = '1111'"), rows.Rows(0)("Value"))
+        Assert.AreEqual({"5/" & Scalar("SELECT Account FROM accAccounts WHERE AccountNumber = '1111'")}, Rules())
     End Sub
 
     ''' <summary>H4-H6: a node, a customer's account or no account is refused, and Save is cancelled.</summary>
     <Test> Public Sub AccountMustBeAPostingAccountOfNoCustomer()
-        frm = Screen.Open("frmAdvancedSecurityST")
-        Tool(frm, "New")
-        Control(Of ComboBox)(frm, "cmbUsers").SelectedValue = userNo
-        Control(Of ComboBox)(frm, "cmbType").SelectedValue = 5
+        NewRule("frmAdvancedSecurityST", 5)
         ' Each is typed after a good account, whose name must go.
         For Each number As String In {"111", "1121", "9999"}
             TypeAndLeave("txtAccount", "1112")
@@ -119,21 +92,15 @@ Imports System.Reflection
         Assert.AreEqual({"Invalid Account", "Customer Account", "Invalid Account"}, Messages)
         Tool(frm, "Save")
         Assert.AreEqual("ادخل رقم الحساب", ErrorText("errProv", "txtAccount"))
-        Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM cmnAdvancedSecurity WHERE [User] = @u", "@u", userNo))
+        Assert.IsEmpty(Rules())
     End Sub
 
     <Test> Public Sub LimitUserToPortfolioType()
-        frm = Screen.Open("frmAdvancedSecurityPTyp")
-        Tool(frm, "New")
-        Control(Of ComboBox)(frm, "cmbUsers").SelectedValue = userNo
-        Control(Of ComboBox)(frm, "cmbType").SelectedValue = 3
+        NewRule("frmAdvancedSecurityPTyp", 3)
         Control(Of ComboBox)(frm, "cmbValue").SelectedValue = 2
         Tool(frm, "Save")
         Assert.IsEmpty(Messages)
-        Dim rows As DataTable = Query("SELECT Type, [Value] FROM cmnAdvancedSecurity WHERE [User] = @u", "@u", userNo)
-        Assert.AreEqual(1, rows.Rows.Count)
-        Assert.AreEqual(3, rows.Rows(0)("Type"))
-        Assert.AreEqual(2, rows.Rows(0)("Value"))
+        Assert.AreEqual({"3/2"}, Rules())
     End Sub
 
     ''' <summary>Browse lists the rules; the one picked is shown.</summary>
@@ -163,6 +130,19 @@ Imports System.Reflection
         Assert.IsFalse(accounts.IsNode(accountNo))
         Assert.IsEmpty(Messages)
     End Sub
+
+    ''' <summary>Opens the screen, presses New and chooses the test's user and the type.</summary>
+    Private Sub NewRule(ByVal name As String, ByVal type As Integer)
+        frm = Screen.Open(name)
+        Tool(frm, "New")
+        Control(Of ComboBox)(frm, "cmbUsers").SelectedValue = userNo
+        Control(Of ComboBox)(frm, "cmbType").SelectedValue = type
+    End Sub
+
+    ''' <summary>The saved rules of the test's user, as Type/Value.</summary>
+    Private Function Rules() As String()
+        Return Query("SELECT Type, [Value] FROM cmnAdvancedSecurity WHERE [User] = @u", "@u", userNo).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0)) & "/" & CStr(r(1))).ToArray()
+    End Function
 
     ''' <summary>Types an account number in the box and moves the focus on, as a user leaves the box.</summary>
     Private Sub TypeAndLeave(ByVal box As String, ByVal text As String)

@@ -12,7 +12,8 @@ if [ -z "$DISPLAY" ]; then
   sleep 1
 fi
 export MONO_IOMAP=all
-runner=$(ls ~/.nuget/packages/nunit.consolerunner/3.16.3/tools/nunit3-console.exe)
+packages=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')
+runner=$packages/nunit.consolerunner/3.16.3/tools/nunit3-console.exe
 set +e
 mono "$runner" tests/bin/Release/net48/Security.Tests.dll --inprocess --workers=0 --noheader --work=tests/bin "$@"
 code=$?

@@ -9,15 +9,18 @@ Public Class frmGeneralForm
     Private rebinding As New List(Of ListControl)
 
     ''' <summary>
-    ''' Two things Mono's Windows Forms do otherwise than the screens expect are set right before
+    ''' Three things Mono's Windows Forms do otherwise than the screens expect are set right before
     ''' the screen is shown:
     ''' - its list controls bind a combo whose DataSource is a DataSet to the DataSet itself and
     '''   ignore the table part of a "table.column" member, so they would list nothing: such a combo
     '''   is pointed at the table and the bare column names, now and whenever the screen changes
-    '''   its members; and when its list is filled anew it may leave no item selected while the
-    '''   list stands on a row, so the selection follows the list again;
+    '''   its members; and when its list, or the DataTable a combo is bound to, is filled anew it
+    '''   may leave no item selected while the list stands on a row, so the selection follows the
+    '''   list again;
     ''' - its DateTimePicker reads a bound Text only in the picker's own format, so a date bound to
-    '''   Text is formatted that way.
+    '''   Text is formatted that way;
+    ''' - its DataGrid fails when the focus leaves it while it has no data source, so a grid the
+    '''   screen binds only later shows an empty table until then.
     ''' </summary>
     Protected Overrides Sub OnCreateControl()
         PrepareControls(Me)
@@ -41,6 +44,8 @@ Public Class frmGeneralForm
             ElseIf TypeOf c Is DateTimePicker AndAlso c.DataBindings("Text") IsNot Nothing Then
                 c.DataBindings("Text").FormattingEnabled = True
                 c.DataBindings("Text").FormatString = If(CType(c, DateTimePicker).Format = DateTimePickerFormat.Custom, CType(c, DateTimePicker).CustomFormat, Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern)
+            ElseIf TypeOf c Is DataGrid AndAlso CType(c, DataGrid).DataSource Is Nothing Then
+                CType(c, DataGrid).DataSource = New DataTable
             End If
             PrepareControls(c)
         Next
@@ -53,6 +58,8 @@ Public Class frmGeneralForm
             table = CType(list.DataSource, DataSet).Tables(list.DisplayMember.Split("."c)(0))
         End If
         If table Is Nothing OrElse rebinding.Contains(list) Then Return
+        Dim cm As CurrencyManager = CType(BindingContext(table), CurrencyManager)
+        AddHandler cm.ListChanged, Sub() FollowList(list, cm)
         Dim prefix As String = table.TableName & "."
         Dim display As String = list.DisplayMember, value As String = list.ValueMember
         If list.DataSource Is table AndAlso Not display.StartsWith(prefix, StringComparison.OrdinalIgnoreCase) _
@@ -67,8 +74,6 @@ Public Class frmGeneralForm
             list.DataSource = table
             list.DisplayMember = display
             list.ValueMember = value
-            Dim cm As CurrencyManager = CType(BindingContext(table), CurrencyManager)
-            AddHandler cm.ListChanged, Sub() FollowList(list, cm)
         Finally
             rebinding.Remove(list)
             If own Then Release()

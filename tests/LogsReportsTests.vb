@@ -2,6 +2,21 @@ Imports CrystalDecisions.Windows.Forms
 
 <TestFixture> Public Class LogsReportsTests
 
+    ''' <summary>
+    ''' A log screen opens on its first table or action type, and the focus leaves its grid, not yet
+    ''' filled, for a button as a click moves it.
+    ''' </summary>
+    <Test> Public Sub LogScreensOpenReadyForAClick()
+        For Each name As String In {"frmEntryLog", "frmEntryLogFiles", "frmUserActions"}
+            Dim frm As Form = Screen.Open(name)
+            Assert.AreEqual(0, Control(Of ComboBox)(frm, "cmbTable").SelectedIndex, name)
+            Control(Of DataGrid)(frm, "grdLog").Select()
+            Control(Of Button)(frm, "btnLog").Select()
+            Assert.AreSame(Control(Of Button)(frm, "btnLog"), frm.ActiveControl, name)
+            frm.Close()
+        Next
+    End Sub
+
     <Test> Public Sub EntryLogOfOneRecord()
         Dim name As String = "سجل " & Tag()
         Dim groups As Form = Screen.Open("frmUserGroups")

@@ -58,6 +58,9 @@ Partial Public Class frmGroupPrivilages
         cmbGroups.DataSource = dtGroups
         cmbGroups.DisplayMember = "GroupNameAr"
         cmbGroups.ValueMember = "id"
+        ' The handler is called directly so the first group's systems are shown without waiting
+        ' for a selection change.
+        cmbUsers_SelectedIndexChanged(sender, e)
     End Sub
 
     Private Sub FillSystemList(ByVal group As Integer)

@@ -461,10 +461,10 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
             Dim [rows] As DataRow() = dtPrivilages.Select("user = " & cmbUsers.SelectedValue & " AND system = " & dtSystems.Rows(i)(0))
             If [rows].Length = 0 Then
                 dtDeniedSystems.ImportRow(dtSystems.Rows(i))
-                lstDeniedSystems.Items.Add(dtSystems.Rows(i)(1))
+                lstDeniedSystems.Items.Add(dtSystems.Rows(i)(IIf(SystemSettings.CurentLanguage = clsLanguage.Language.Ar, 1, 2)))
             Else
                 dtAllowedSystems.ImportRow(dtSystems.Rows(i))
-                lstAllowedSystems.Items.Add(dtSystems.Rows(i)(1), [rows](0)(3))
+                lstAllowedSystems.Items.Add(dtSystems.Rows(i)(IIf(SystemSettings.CurentLanguage = clsLanguage.Language.Ar, 1, 2)), [rows](0)(3))
             End If
         Next
         lstDeniedProcedures.Items.Clear()
@@ -490,6 +490,8 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
                 cmbGroups.DisplayMember = "GroupNameEn"
             End If
             cmbGroups.ValueMember = "id"
+            ' No group stands chosen until the user picks one, so that picking the first copies it.
+            cmbGroups.SelectedIndex = -1
         End If
     End Sub
 #End Region

@@ -25,7 +25,7 @@ Public Class frmSettings
 #End Region
 
     Private Sub frmSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If Common.clsCommon.SystemSettings.CurentLanguage = Utilities.clsLanguage.Language.[Arebic] Then
+        If Common.clsCommon.SystemSettings.CurentLanguage = Utilities.clsLanguage.Language.English Then
             ClsL.CurrentLanguage = Common.clsCommon.SystemSettings.CurentLanguage
             ClsL.SystemNo = 20000
             ClsL.CurrentForm = FrmID

@@ -158,13 +158,15 @@
         Dim gid As Integer = NewGroup(group)
         Query("INSERT INTO cmnGroupPrivilages VALUES (@g, 1, '00000003')", "@g", gid)
         Query("INSERT INTO cmnPrivilages VALUES (@u, 1, '00000010', 0, NULL, 1), (@u, 2, '00000001', 1, NULL, 1)", "@u", id)
-        Dim frm As Form = OpenFor("frmPrivilages", "cmbUsers", id)
+        ' In English the lists show the English names after the copy too.
+        Dim frm As Form = Open("frmPrivilages", "en")
+        Control(Of ComboBox)(frm, "cmbUsers").SelectedValue = id
         Control(Of CheckBox)(frm, "chkUserGroups").Checked = True
         Pump()
         Control(Of ComboBox)(frm, "cmbGroups").SelectedValue = gid
         Pump()
-        Assert.AreEqual({Security}, Items(frm, "lstAllowedSystems"))
-        Assert.AreEqual({Accounts}, Items(frm, "lstDeniedSystems"))
+        Assert.AreEqual({"Security"}, Items(frm, "lstAllowedSystems"))
+        Assert.AreEqual({"Accounts"}, Items(frm, "lstDeniedSystems"))
         Click(frm, "btnSave")
 
         Dim rows As DataTable = Query("SELECT system, accessLevel, active, interfaceLanguage FROM cmnPrivilages WHERE [user] = @u", "@u", id)
@@ -173,6 +175,30 @@
         Assert.AreEqual(1, Audits("Add User to Group", "UserName=" & login & "۞GroupName=" & group))
         Assert.IsEmpty(Messages)
         frm.Close()
+    End Sub
+
+    ''' <summary>Ticking the group box chooses no group, so picking the first group copies it.</summary>
+    <Test> Public Sub CopyFirstGroupToUser()
+        Dim login As String = Nothing
+        Dim id As Integer = NewUser(login)
+        Dim first As DataRow = Query("SELECT id, GroupNameAr FROM cmnUserGroups ORDER BY id").Rows(0)
+        Query("INSERT INTO cmnPrivilages VALUES (@u, 2, '00000001', 1, NULL, 1)", "@u", id)
+        Query("INSERT INTO cmnGroupPrivilages VALUES (@g, 1, '00000003')", "@g", first("id"))
+        Try
+            Dim frm As Form = OpenFor("frmPrivilages", "cmbUsers", id)
+            Control(Of CheckBox)(frm, "chkUserGroups").Checked = True
+            Pump()
+            Assert.AreEqual(-1, Control(Of ComboBox)(frm, "cmbGroups").SelectedIndex)
+            Control(Of ComboBox)(frm, "cmbGroups").SelectedIndex = 0
+            Pump()
+            Assert.AreEqual({Security}, Items(frm, "lstAllowedSystems"))
+            Click(frm, "btnSave")
+            Assert.AreEqual({1, "00000003"}, Query("SELECT system, accessLevel FROM cmnPrivilages WHERE [user] = @u", "@u", id).Rows.Cast(Of DataRow)().SelectMany(Function(r) r.ItemArray).ToArray())
+            Assert.AreEqual(1, Audits("Add User to Group", "UserName=" & login & "۞GroupName=" & CStr(first("GroupNameAr"))))
+            frm.Close()
+        Finally
+            Query("DELETE FROM cmnGroupPrivilages WHERE [group] = @g", "@g", first("id"))
+        End Try
     End Sub
 
     <Test> Public Sub BrowseActiveFunctions()
@@ -212,6 +238,21 @@
         frm.Close()
     End Sub
 
+    ''' <summary>The group screen shows its first group's systems as it opens.</summary>
+    <Test> Public Sub GroupPrivilegesOpenOnFirstGroup()
+        Dim first As Integer = Scalar("SELECT id FROM cmnUserGroups ORDER BY id")
+        Query("INSERT INTO cmnGroupPrivilages VALUES (@g, 2, '00000001')", "@g", first)
+        Try
+            Dim frm As Form = Open("frmGroupPrivilages")
+            Assert.AreEqual(first, Control(Of ComboBox)(frm, "cmbGroups").SelectedValue)
+            Assert.AreEqual({Accounts}, Items(frm, "lstAllowedSystems"))
+            Assert.AreEqual({Security}, Items(frm, "lstDeniedSystems"))
+            frm.Close()
+        Finally
+            Query("DELETE FROM cmnGroupPrivilages WHERE [group] = @g", "@g", first)
+        End Try
+    End Sub
+
     <Test> Public Sub GrantAndDenyFunctionsToGroup()
         Dim group As String = Nothing
         Dim gid As Integer = NewGroup(group)
@@ -236,7 +277,8 @@
     <Test> Public Sub SetPasswordPolicy()
         Dim settings As String = "SELECT [Value] FROM cmnSecuritySettings WHERE [Group] = 1 ORDER BY Item"
         Try
-            Dim frm As Form = Open("frmSettings")
+            Dim frm As Form = Open("frmSettings", "en")
+            Assert.AreEqual("Minimum Password Length", Control(Of Label)(frm, "lblMinLength").Text)
             Assert.AreEqual({"6", "90", "7"}, {Control(Of TextBox)(frm, "txtMinLength").Text, Control(Of TextBox)(frm, "txtPasswordChange").Text, Control(Of TextBox)(frm, "txtExpiryInterval").Text})
             Assert.IsTrue(Control(Of CheckBox)(frm, "chkAlphaNumeric").Checked)
             Assert.IsTrue(Control(Of CheckBox)(frm, "chkUniquePassword").Checked)

@@ -134,12 +134,13 @@ Public Class frmAdvancedSecurity
         Try
             If txtNode.Text <> "" Then
                 Dim IsNode As Boolean
-                ' IsNode throws for an unknown number. In that case the labels keep their previous
-                ' values.
+                ' IsNode throws for an unknown number, which is cleared like any invalid account.
                 Try
                     IsNode = clsacc.IsNode(txtNode.Text)
                 Catch ex As Exception
                     MessageBox.Show("Invalid Account")
+                    lblAccountName.Text = ""
+                    lblNodeID.Text = "0"
                     Exit Sub
                 End Try
                 If IsNode = True Then

@@ -36,12 +36,13 @@ Public Class frmEntryLogFiles
             Dim dr As DataRow
 
             ' Square brackets in the table name are doubled so the name stays one quoted
-            ' identifier; the dates go in as parameters.
+            ' identifier; the dates go in as parameters. BETWEEN takes both ends, so the to-day
+            ' counts up to its last instant that a datetime holds (23:59:59.997).
             SQLString = "SELECT recordId FROM [Log_" & Replace(CStr(cmbTable.SelectedValue), "]", "]]") & "] WHERE logDate BETWEEN @fromDate AND @toDate GROUP BY recordId"
             cmdRecordID.CommandText = SQLString
             cmdRecordID.CommandType = CommandType.Text
             cmdRecordID.Parameters.Add("@fromDate", dtFromDate.Value.Date)
-            cmdRecordID.Parameters.Add("@toDate", dtUpToDate.Value.Date)
+            cmdRecordID.Parameters.Add("@toDate", dtUpToDate.Value.Date.AddDays(1).AddMilliseconds(-3))
             cmdRecordID.Connection = cnPririnor
             da.SelectCommand = cmdRecordID
             da.Fill(dtRecordID)
@@ -53,7 +54,7 @@ Public Class frmEntryLogFiles
             For Each dr In dtRecordID.Rows
                 ' The row is looked up by SelectedIndex, which works because the combo box is
                 ' bound to this same table in the same order.
-                dtTempLog = RecordLog.GetRecordLog(CStr(dsTables.Tables("logReports").Rows(cmbTable.SelectedIndex).Item("tableName")), CStr(dr("recordId")), dtFromDate.Value.Date, dtUpToDate.Value.Date, False, False)
+                dtTempLog = RecordLog.GetRecordLog(CStr(dsTables.Tables("logReports").Rows(cmbTable.SelectedIndex).Item("tableName")), CStr(dr("recordId")), dtFromDate.Value.Date, dtUpToDate.Value.Date.AddDays(1).AddMilliseconds(-3), False, False)
                 ' The first result's columns are copied so every imported row fits the same shape.
                 If dtLog.Rows.Count = 0 Then dtLog = dtTempLog.Clone()
                 For Each drTempLog As DataRow In dtTempLog.Rows

@@ -22,7 +22,9 @@ Public Class frmLoginTrialsError
             ' Fill adds to existing rows, so the previous results are cleared first.
             dsReports.cmnLoginTrials.Clear()
             daRep.SelectCommand.Parameters("@Date").Value = Me.dtFromDate.Value.Date
-            daRep.SelectCommand.Parameters("@ToDate").Value = dtUpToDate.Value.Date
+            ' BETWEEN takes both ends, so the to-day counts up to its last instant that a datetime
+            ' holds (23:59:59.997).
+            daRep.SelectCommand.Parameters("@ToDate").Value = dtUpToDate.Value.Date.AddDays(1).AddMilliseconds(-3)
             daRep.Fill(dsReports.cmnLoginTrials)
         Catch ex As Exception
             MessageBox.Show(ex.Message)

@@ -721,8 +721,8 @@ Public Class frmSupport
     ''' Errors pass up to the caller.
     ''' </summary>
     Public Function AddAccount(ByVal accountNumber As String, ByVal NameAr As String, ByVal ShortNameAr As String, ByVal NameEn As String, ByVal ShortNameEn As String, ByVal parent As Integer, ByVal level As Integer, ByVal Currency As Integer, ByVal accountNature As Integer, ByVal accountClassification As Integer, Optional ByVal Transaction As SqlTransaction = Nothing) As Integer
+        Dim bClose As Boolean
         Try
-            Dim bClose As Boolean
             If cnPririnor.State = ConnectionState.Closed Then
                 cnPririnor.Open()
                 bClose = True
@@ -748,6 +748,8 @@ Public Class frmSupport
             cmd.ExecuteNonQuery()
         Catch Ex As Exception
             Throw Ex
+        Finally
+            If bClose Then cnPririnor.Close()
         End Try
     End Function
 

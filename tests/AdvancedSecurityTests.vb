@@ -35,14 +35,13 @@ Imports System.Reflection
     ''' <summary>H1/H2: only a node one level above the posting accounts is accepted; without one, Save is cancelled.</summary>
     <Test> Public Sub NodeMustBeAboveThePostingAccounts()
         NewRule("frmAdvancedSecurity", 1)
-        ' A posting account and a level-1 node are refused after a good node, and the name goes;
-        ' a number that is no account is refused too.
-        For Each number As String In {"1121", "1"}
+        ' A posting account, a level-1 node and a number that is no account are refused after a
+        ' good node, and the name goes.
+        For Each number As String In {"1121", "1", "9999"}
             TypeAndLeave("txtNode", "112")
             TypeAndLeave("txtNode", number)
             Assert.AreEqual("", Control(Of Label)(frm, "lblAccountName").Text, number)
         Next
-        TypeAndLeave("txtNode", "9999")
         Assert.AreEqual({"Invalid Account", "Invalid Account", "Invalid Account"}, Messages)
         Tool(frm, "Save")
         Assert.AreEqual("ادخل رقم الحساب الرئيس", ErrorText("er", "txtNode"))

@@ -45,20 +45,21 @@ Imports CrystalDecisions.Windows.Forms
     <Test> Public Sub EntryLogOfTableForPeriod()
         Dim day As Date = SomeDay()
         Dim first As Integer = 900001
-        ' The first record changes twice in the period and once after it, the second once in it,
-        ' the third only after it.
+        ' The first record changes twice in the period and once after it, the second twice in it,
+        ' once late on its last day, the third only at the first instant after it.
         AddLog(first, day.AddDays(1).AddHours(10), "Insert")
         AddLog(first, day.AddDays(2), "Update")
         AddLog(first, day.AddDays(9), "Update")
         AddLog(first + 1, day.AddDays(2).AddHours(15), "Delete")
-        AddLog(first + 2, day.AddDays(9), "Insert")
+        AddLog(first + 1, day.AddDays(3).AddHours(23.5), "Update")
+        AddLog(first + 2, day.AddDays(4), "Insert")
 
         Dim frm As Form = Screen.Open("frmEntryLogFiles")
         Control(Of ComboBox)(frm, "cmbTable").SelectedValue = "cmnUserGroups"
         Control(Of DateTimePicker)(frm, "dtFromDate").Value = day
         Control(Of DateTimePicker)(frm, "dtUpToDate").Value = day.AddDays(3)
         Control(Of Button)(frm, "btnLog").PerformClick()
-        CollectionAssert.AreEquivalent({first & " Insert", first & " Update", first + 1 & " Delete"}, Values(Shown(frm, "grdLog"), "recordId", "action"))
+        CollectionAssert.AreEquivalent({first & " Insert", first & " Update", first + 1 & " Delete", first + 1 & " Update"}, Values(Shown(frm, "grdLog"), "recordId", "action"))
         Assert.AreEqual(0, Messages.Count)
         frm.Close()
     End Sub
@@ -123,13 +124,14 @@ Imports CrystalDecisions.Windows.Forms
         Dim sql As String = "INSERT INTO cmnLoginTrials (logDate, logDate1, IPAddress, ComputerName, userId, Password) VALUES (@d, @d, @ip, 'PC', 'someone', 'x')"
         Query(sql, "@d", day.AddDays(1).AddHours(8), "@ip", "10.0.0.1")
         Query(sql, "@d", day.AddDays(2), "@ip", "10.0.0.2")
-        Query(sql, "@d", day.AddDays(5), "@ip", "10.0.0.3")
+        Query(sql, "@d", day.AddDays(3).AddHours(23.5), "@ip", "10.0.0.4")
+        Query(sql, "@d", day.AddDays(4), "@ip", "10.0.0.3")
 
         Dim frm As Form = Screen.Open("frmLoginTrialsError")
         Control(Of DateTimePicker)(frm, "dtFromDate").Value = day
         Control(Of DateTimePicker)(frm, "dtUpToDate").Value = day.AddDays(3)
         Control(Of Button)(frm, "btnOk").PerformClick()
-        CollectionAssert.AreEquivalent({"someone 10.0.0.1 PC", "someone 10.0.0.2 PC"}, Values(Shown(frm, "dg"), "userId", "IPAddress", "ComputerName"))
+        CollectionAssert.AreEquivalent({"someone 10.0.0.1 PC", "someone 10.0.0.2 PC", "someone 10.0.0.4 PC"}, Values(Shown(frm, "dg"), "userId", "IPAddress", "ComputerName"))
         frm.Close()
     End Sub
 

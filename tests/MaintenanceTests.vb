@@ -64,8 +64,11 @@ Imports System.Reflection
     <Test> Public Sub BackUpDatabase()
         Dim file As String = Path.Combine(Path.GetTempPath(), "Security_" & Guid.NewGuid().ToString("N") & ".bak")
         Dim lastId As Integer = LastAction()
+        Dim account As String = "111" & Now.ToString("HHmmssfff")
         Dim frm As Form = Screen.Open("frmSupport")
         Try
+            ' Another program's AddAccount on the same screen first leaves the connection as it found it.
+            CType(frm, SecurityLibrary.frmSupport).AddAccount(account, "صندوق", "صندوق", "Cash", "Cash", Scalar("SELECT Account FROM accAccounts WHERE AccountNumber = '111'"), 4, 1, 1, 1)
             Browse(frm, "btnBrows2", "SaveFileDialog", file)
             Assert.AreEqual(file, Control(Of TextBox)(frm, "txtbathSave").Text)
             Control(Of Button)(frm, "btnBackUp").PerformClick()
@@ -76,6 +79,7 @@ Imports System.Reflection
         Finally
             frm.Close()
             IO.File.Delete(file)
+            Query("DELETE FROM accAccounts WHERE AccountNumber = @n", "@n", account)
         End Try
     End Sub
 

@@ -7,6 +7,7 @@ Public Class frmGeneralForm
     Private lists As New List(Of ListControl)
     Private held As New Dictionary(Of ListControl, [Delegate])
     Private rebinding As New List(Of ListControl)
+    Private followed As New List(Of ListControl)
 
     ''' <summary>
     ''' Three things Mono's Windows Forms do otherwise than the screens expect are set right before
@@ -58,8 +59,11 @@ Public Class frmGeneralForm
             table = CType(list.DataSource, DataSet).Tables(list.DisplayMember.Split("."c)(0))
         End If
         If table Is Nothing OrElse rebinding.Contains(list) Then Return
-        Dim cm As CurrencyManager = CType(BindingContext(table), CurrencyManager)
-        AddHandler cm.ListChanged, Sub() FollowList(list, cm)
+        If Not followed.Contains(list) Then
+            followed.Add(list)
+            Dim cm As CurrencyManager = CType(BindingContext(table), CurrencyManager)
+            AddHandler cm.ListChanged, Sub() FollowList(list, cm)
+        End If
         Dim prefix As String = table.TableName & "."
         Dim display As String = list.DisplayMember, value As String = list.ValueMember
         If list.DataSource Is table AndAlso Not display.StartsWith(prefix, StringComparison.OrdinalIgnoreCase) _

@@ -34,15 +34,17 @@ Public Class frmEntryLogFiles
             Dim SQLString As String
             Dim dtTempLog As DataTable
             Dim dr As DataRow
+            ' BETWEEN takes both ends, so the to-day counts up to its last instant that a datetime
+            ' holds (23:59:59.997).
+            Dim toDate As Date = dtUpToDate.Value.Date.AddDays(1).AddMilliseconds(-3)
 
             ' Square brackets in the table name are doubled so the name stays one quoted
-            ' identifier; the dates go in as parameters. BETWEEN takes both ends, so the to-day
-            ' counts up to its last instant that a datetime holds (23:59:59.997).
+            ' identifier; the dates go in as parameters.
             SQLString = "SELECT recordId FROM [Log_" & Replace(CStr(cmbTable.SelectedValue), "]", "]]") & "] WHERE logDate BETWEEN @fromDate AND @toDate GROUP BY recordId"
             cmdRecordID.CommandText = SQLString
             cmdRecordID.CommandType = CommandType.Text
             cmdRecordID.Parameters.Add("@fromDate", dtFromDate.Value.Date)
-            cmdRecordID.Parameters.Add("@toDate", dtUpToDate.Value.Date.AddDays(1).AddMilliseconds(-3))
+            cmdRecordID.Parameters.Add("@toDate", toDate)
             cmdRecordID.Connection = cnPririnor
             da.SelectCommand = cmdRecordID
             da.Fill(dtRecordID)
@@ -54,7 +56,7 @@ Public Class frmEntryLogFiles
             For Each dr In dtRecordID.Rows
                 ' The row is looked up by SelectedIndex, which works because the combo box is
                 ' bound to this same table in the same order.
-                dtTempLog = RecordLog.GetRecordLog(CStr(dsTables.Tables("logReports").Rows(cmbTable.SelectedIndex).Item("tableName")), CStr(dr("recordId")), dtFromDate.Value.Date, dtUpToDate.Value.Date.AddDays(1).AddMilliseconds(-3), False, False)
+                dtTempLog = RecordLog.GetRecordLog(CStr(dsTables.Tables("logReports").Rows(cmbTable.SelectedIndex).Item("tableName")), CStr(dr("recordId")), dtFromDate.Value.Date, toDate, False, False)
                 ' The first result's columns are copied so every imported row fits the same shape.
                 If dtLog.Rows.Count = 0 Then dtLog = dtTempLog.Clone()
                 For Each drTempLog As DataRow In dtTempLog.Rows

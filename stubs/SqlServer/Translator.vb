@@ -481,24 +481,6 @@ Friend Class Translator
                 If elseExpr IsNot Nothing Then sql.Append(" ELSE ").Append(ToFamily(elseExpr, t).Sql)
                 sql.Append(" END")
                 Return New TExpr(sql.ToString(), t)
-            Case TypeOf e Is SimpleCaseExpression
-                Dim c As SimpleCaseExpression = DirectCast(e, SimpleCaseExpression)
-                Dim input As TExpr = Expr(c.InputExpression, qs)
-                Dim branches As New List(Of TExpr)
-                For Each w As SimpleWhenClause In c.WhenClauses
-                    branches.Add(Expr(w.ThenExpression, qs))
-                Next
-                Dim elseExpr As TExpr = If(c.ElseExpression Is Nothing, Nothing, Expr(c.ElseExpression, qs))
-                Dim all As New List(Of TExpr)(branches)
-                If elseExpr IsNot Nothing Then all.Add(elseExpr)
-                Dim t As TypeInfo = CommonType(all)
-                Dim sql As New StringBuilder("CASE")
-                For i As Integer = 0 To branches.Count - 1
-                    sql.Append(" WHEN ").Append(Compare(input, "=", Expr(c.WhenClauses(i).WhenExpression, qs))).Append(" THEN ").Append(ToFamily(branches(i), t).Sql)
-                Next
-                If elseExpr IsNot Nothing Then sql.Append(" ELSE ").Append(ToFamily(elseExpr, t).Sql)
-                sql.Append(" END")
-                Return New TExpr(sql.ToString(), t)
             Case TypeOf e Is ScalarSubquery
                 Dim qo As QueryOut = Query(DirectCast(e, ScalarSubquery).QueryExpression, qs)
                 If qo.Columns.Count <> 1 Then Throw New TsqlError(116, "Only one expression can be specified in the select list when the subquery is not introduced with EXISTS.")

@@ -10,7 +10,7 @@ Public Class frmGeneralForm
     Private followed As New List(Of ListControl)
 
     ''' <summary>
-    ''' Three things Mono's Windows Forms do otherwise than the screens expect are set right before
+    ''' Four things Mono's Windows Forms do otherwise than the screens expect are set right before
     ''' the screen is shown:
     ''' - its list controls bind a combo whose DataSource is a DataSet to the DataSet itself and
     '''   ignore the table part of a "table.column" member, so they would list nothing: such a combo
@@ -21,7 +21,10 @@ Public Class frmGeneralForm
     ''' - its DateTimePicker reads a bound Text only in the picker's own format, so a date bound to
     '''   Text is formatted that way;
     ''' - its DataGrid fails when the focus leaves it while it has no data source, so a grid the
-    '''   screen binds only later shows an empty table until then.
+    '''   screen binds only later shows an empty table until then;
+    ''' - its Button of the standard style draws no caption whose line does not fit inside the
+    '''   button's inner edges (4 px on each side), so such a button takes the system style, which
+    '''   draws it.
     ''' </summary>
     Protected Overrides Sub OnCreateControl()
         PrepareControls(Me)
@@ -47,6 +50,8 @@ Public Class frmGeneralForm
                 c.DataBindings("Text").FormatString = If(CType(c, DateTimePicker).Format = DateTimePickerFormat.Custom, CType(c, DateTimePicker).CustomFormat, Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern)
             ElseIf TypeOf c Is DataGrid AndAlso CType(c, DataGrid).DataSource Is Nothing Then
                 CType(c, DataGrid).DataSource = New DataTable
+            ElseIf TypeOf c Is Button AndAlso CType(c, Button).FlatStyle = FlatStyle.Standard AndAlso c.Height - 8 < TextRenderer.MeasureText(c.Text, c.Font).Height Then
+                CType(c, Button).FlatStyle = FlatStyle.System
             End If
             PrepareControls(c)
         Next

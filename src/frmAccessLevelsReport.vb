@@ -55,14 +55,16 @@ Public Class frmAccessLevelsReport
         daReport.Fill(dsReports, "AccessLevels")
         rptAccessLevels.Database.Tables("AccessLevels").SetDataSource(dsReports)
         If SystemSettings.CurentLanguage = clsLanguage.Language.English Then
-            rptAccessLevels.DataDefinition.FormulaFields("Firm").Text = "'" & SystemSettings.FirmEn & "'"
+            rptAccessLevels.DataDefinition.FormulaFields("Firm").Text = "'" & Replace(SystemSettings.FirmEn, "'", "''") & "'"
             rptAccessLevels.DataDefinition.FormulaFields("ReportTitle").Text = "'Access Level'"
         Else
-            rptAccessLevels.DataDefinition.FormulaFields("Firm").Text = "'" & SystemSettings.Firm & "'"
+            rptAccessLevels.DataDefinition.FormulaFields("Firm").Text = "'" & Replace(SystemSettings.Firm, "'", "''") & "'"
             rptAccessLevels.DataDefinition.FormulaFields("ReportTitle").Text = "'" & "الصلاحيات" & "'"
         End If
-        rptAccessLevels.DataDefinition.FormulaFields("UserID").Text = "'" & CommonUser.UserId & "'"
+        rptAccessLevels.DataDefinition.FormulaFields("UserID").Text = "'" & Replace(CommonUser.UserId, "'", "''") & "'"
         CrystalReportViewer1.DisplayGroupTree = False
+        ' The report shown before is closed, so its engine resources are released.
+        If CrystalReportViewer1.ReportSource IsNot Nothing Then CType(CrystalReportViewer1.ReportSource, ReportClass).Close()
         CrystalReportViewer1.ReportSource = rptAccessLevels
         rptDataTable.Clear()
 

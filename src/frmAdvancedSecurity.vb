@@ -162,6 +162,10 @@ Public Class frmAdvancedSecurity
                     lblAccountName.Text = ""
                     lblNodeID.Text = "0"
                 End If
+            Else
+                ' An emptied box leaves no node, so the save is refused.
+                lblAccountName.Text = ""
+                lblNodeID.Text = "0"
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)

@@ -140,6 +140,9 @@ Public Class frmAdvancedSecurityST
                 ' the rule.
                 Me.lblAccountID.Text = clsacc.GetAccountId(txtAccount.Text, False)
                 Me.lblAccountName.Text = clsacc.GetAccountName(CInt(Val(Me.lblAccountID.Text)))
+            Else
+                ' An emptied box leaves no account, so the save is refused.
+                Me.lblAccountName.Text = ""
             End If
 
         Catch ex As Exception

@@ -97,17 +97,19 @@ Public Class frmGroupAccessLevelsReport
 
         If Common.clsCommon.SystemSettings.CurentLanguage = Utilities.clsLanguage.Language.English Then
             ' Crystal formula text must be a quoted string literal, so each value is wrapped
-            ' in single quotes.
-            MyReport.DataDefinition.FormulaFields("Firm").Text = "'" & Common.clsCommon.SystemSettings.FirmEn & "'"
+            ' in single quotes and a quote inside it is doubled.
+            MyReport.DataDefinition.FormulaFields("Firm").Text = "'" & Replace(Common.clsCommon.SystemSettings.FirmEn, "'", "''") & "'"
             MyReport.DataDefinition.FormulaFields("ReportTitle").Text = "'User Groups Access Levels'"
         Else
-            MyReport.DataDefinition.FormulaFields("Firm").Text = "'" & Common.clsCommon.SystemSettings.Firm & "'"
+            MyReport.DataDefinition.FormulaFields("Firm").Text = "'" & Replace(Common.clsCommon.SystemSettings.Firm, "'", "''") & "'"
             MyReport.DataDefinition.FormulaFields("ReportTitle").Text = "'صلاحيات مجموعات المستخدمين'"
         End If
         ' CurrentUser must be set before the button is clicked.
-        MyReport.DataDefinition.FormulaFields("UserID").Text = "'" & CommonUser.UserId & "'"
+        MyReport.DataDefinition.FormulaFields("UserID").Text = "'" & Replace(CommonUser.UserId, "'", "''") & "'"
 
         Me.CrystalReportViewer1.DisplayGroupTree = False
+        ' The report shown before is closed, so its engine resources are released.
+        If Me.CrystalReportViewer1.ReportSource IsNot Nothing Then CType(Me.CrystalReportViewer1.ReportSource, ReportClass).Close()
         Me.CrystalReportViewer1.ReportSource = MyReport
         ' The report reads dsReports, not dt, so dt can be emptied here.
         dt.Clear()

@@ -209,6 +209,8 @@ Public Class frmMaintenance
             cmd.CommandText += "WHERE name = @LogicalFileName DROP TABLE DummyTrans PRINT '*** Perform a full database backup ***' SET NOCOUNT OFF"
 
             If type = ActionType.Shrink Then
+                ' The script may run up to its 10 minutes, longer than a command's default 30 seconds.
+                cmd.CommandTimeout = 0
                 cmd.ExecuteNonQuery()
                 MessageBox.Show("Shrink Database is complete")
             End If

@@ -398,10 +398,11 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
             dtsystemAccessLog.Rows.Clear()
             dtAccessLevelLog.Rows.Clear()
             GroupName = ""
+            ' The edits count as saved only now; after an error they stay pending for another Save.
+            dtPrivilages.AcceptChanges()
         Catch ex
             MessageBox.Show(ex.Message)
         Finally
-            dtPrivilages.AcceptChanges()
             cnPririnor.Close()
         End Try
     End Sub
@@ -478,7 +479,9 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
     End Sub
     Private Sub chkUserGroups_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkUserGroups.CheckedChanged
         ' The combo stays bound to dtGroups, so clearing it empties the group list when the box is
-        ' unchecked.
+        ' unchecked. Filling the bound list again moves it to the first group, which is no choice
+        ' of the user, so the copy handler is detached meanwhile.
+        RemoveHandler cmbGroups.SelectedIndexChanged, AddressOf cmbGroups_SelectedIndexChanged
         dtGroups.Clear()
         If chkUserGroups.Checked Then
             cm.CommandText = "SELECT * FROM cmnUserGroups"
@@ -493,6 +496,7 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
             ' No group stands chosen until the user picks one, so that picking the first copies it.
             cmbGroups.SelectedIndex = -1
         End If
+        AddHandler cmbGroups.SelectedIndexChanged, AddressOf cmbGroups_SelectedIndexChanged
     End Sub
 #End Region
 

@@ -37,7 +37,7 @@ Public Class frmSecurityActionsReport
     End Sub
     Private Sub cmbSystem_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSystem.SelectedIndexChanged
         Try
-            If Not chkSystem.Text = "" Then
+            If Not cmbSystem.Text = "" Then
                 dsLookup.cmnAccessLevels.Clear()
                 daAccessLevel.SelectCommand.Parameters("@System").Value = cmbSystem.SelectedValue
                 daAccessLevel.Fill(dsLookup.cmnAccessLevels)
@@ -79,7 +79,7 @@ Public Class frmSecurityActionsReport
             ' The command is reused on every click, so the parameters are cleared first; otherwise
             ' a second click would add @Date again.
             daReports.SelectCommand.Parameters.Add("@Date", dtFromDate.Value.Date)
-            daReports.SelectCommand.Parameters.Add("@ToDate", dtUpToDate.Value.Date)
+            daReports.SelectCommand.Parameters.Add("@ToDate", dtUpToDate.Value.Date.AddDays(1).AddMilliseconds(-3))
 
             Dim Sql As String
             
@@ -91,8 +91,9 @@ Public Class frmSecurityActionsReport
             Sql &= "AND cmnSecurityActions.system = cmnAccessLevels.system INNER JOIN cmnUsers ON cmnSecurityActions.userId = cmnUsers.id INNER JOIN "
             Sql &= "cmnSystems ON cmnAccessLevels.system = cmnSystems.systemNo "
             Sql &= "INNER JOIN cmnUsers cmnUsers_1 ON cmnSecurityActions.userId1 = cmnUsers_1.id "
-            ' Both bounds have their time part dropped, and Between includes both ends. For
-            ' example, 1 to 5 March gives 00:00 on 1 March through 00:00 on 5 March.
+            ' Between includes both ends, so the to-day counts up to its last instant that a
+            ' datetime holds. For example, 1 to 5 March gives 00:00 on 1 March through
+            ' 23:59:59.997 on 5 March.
             Sql &= "Where cmnSecurityActions.logDate1 Between @Date AND @ToDate "
 
             If ChkUser.Checked Then
@@ -132,18 +133,21 @@ Public Class frmSecurityActionsReport
             Report = New rptSecurityActionsReport
             Report.Database.Tables("cmnSecurityActions").SetDataSource(Me.dsReports.cmnSecurityActions)
             If Common.clsCommon.SystemSettings.CurentLanguage = Utilities.clsLanguage.Language.Arabic Then
-                ' The single quotes make Crystal read the value as a string literal.
-                Report.DataDefinition.FormulaFields("Firm").Text = "'" & Common.clsCommon.SystemSettings.Firm & "'"
+                ' The single quotes make Crystal read the value as a string literal; a quote inside
+                ' it is doubled.
+                Report.DataDefinition.FormulaFields("Firm").Text = "'" & Replace(Common.clsCommon.SystemSettings.Firm, "'", "''") & "'"
             Else
-                Report.DataDefinition.FormulaFields("Firm").Text = "'" & Common.clsCommon.SystemSettings.FirmEn & "'"
+                Report.DataDefinition.FormulaFields("Firm").Text = "'" & Replace(Common.clsCommon.SystemSettings.FirmEn, "'", "''") & "'"
             End If
 
 
-            Report.DataDefinition.FormulaFields("UserID").Text = "'" & CommonUser.UserId & "'"
+            Report.DataDefinition.FormulaFields("UserID").Text = "'" & Replace(CommonUser.UserId, "'", "''") & "'"
 
             ' The dates are turned into text in the current culture's format.
             Report.DataDefinition.FormulaFields("ReportTitle").Text = "' حركات المستخدمين من تاريخ" & dtFromDate.Value.Date & " الى تاريخ " & dtUpToDate.Value.Date & "'"
             CrystalReportViewer1.DisplayGroupTree = False
+            ' The report shown before is closed, so its engine resources are released.
+            If CrystalReportViewer1.ReportSource IsNot Nothing Then CType(CrystalReportViewer1.ReportSource, ReportClass).Close()
             CrystalReportViewer1.ReportSource = Report
             ' This is reached only when every earlier step has succeeded.
             CommonUser.AddLogFile(Me, CommonUser, Nothing)

@@ -79,75 +79,78 @@ Public Class frmSettings
 
         ' The connection is opened after Fill, since Fill opens and closes a closed connection on
         ' its own.
-        cn.Open()
+        Try
+            cn.Open()
 
-        Dim sql As String
-        Dim dr() As DataRow
+            Dim sql As String
+            Dim dr() As DataRow
 
-        ' Each item is saved on its own, updated if its row exists and inserted otherwise.
-        dr = dt.Select("Item = 1")
-        If dr.Length > 0 Then
-            sql = "UPDATE cmnSecuritySettings SET [value] = @value WHERE [Group] = 1 AND Item = 1"
-        Else
-            sql = "INSERT INTO cmnSecuritySettings([Group], Item, [Value]) VALUES(1, 1,@value)"
-        End If
+            ' Each item is saved on its own, updated if its row exists and inserted otherwise.
+            dr = dt.Select("Item = 1")
+            If dr.Length > 0 Then
+                sql = "UPDATE cmnSecuritySettings SET [value] = @value WHERE [Group] = 1 AND Item = 1"
+            Else
+                sql = "INSERT INTO cmnSecuritySettings([Group], Item, [Value]) VALUES(1, 1,@value)"
+            End If
 
-        ' The one command is reused, so old parameters must be cleared first.
-        cm.Parameters.Clear()
-        cm.CommandText = sql
-        ' Val parses only leading digits, so "8abc" saves 8 and empty or non-numeric text saves 0.
-        cm.Parameters.Add(New SqlParameter("@value", Val(txtMinLength.Text)))
-        cm.ExecuteNonQuery()
+            ' The one command is reused, so old parameters must be cleared first.
+            cm.Parameters.Clear()
+            cm.CommandText = sql
+            ' Val parses only leading digits, so "8abc" saves 8 and empty or non-numeric text saves 0.
+            cm.Parameters.Add(New SqlParameter("@value", Val(txtMinLength.Text)))
+            cm.ExecuteNonQuery()
 
-        dr = dt.Select("Item = 2")
-        If dr.Length > 0 Then
-            sql = "UPDATE cmnSecuritySettings SET [value] = @value WHERE [Group] = 1 AND Item = 2"
-        Else
-            sql = "INSERT INTO cmnSecuritySettings([Group], Item, [Value]) VALUES(1, 2,@value)"
-        End If
+            dr = dt.Select("Item = 2")
+            If dr.Length > 0 Then
+                sql = "UPDATE cmnSecuritySettings SET [value] = @value WHERE [Group] = 1 AND Item = 2"
+            Else
+                sql = "INSERT INTO cmnSecuritySettings([Group], Item, [Value]) VALUES(1, 2,@value)"
+            End If
 
-        cm.Parameters.Clear()
-        cm.CommandText = sql
-        cm.Parameters.Add(New SqlParameter("@value", Val(txtPasswordChange.Text)))
-        cm.ExecuteNonQuery()
+            cm.Parameters.Clear()
+            cm.CommandText = sql
+            cm.Parameters.Add(New SqlParameter("@value", Val(txtPasswordChange.Text)))
+            cm.ExecuteNonQuery()
 
-        dr = dt.Select("Item = 3")
-        If dr.Length > 0 Then
-            sql = "UPDATE cmnSecuritySettings SET [value] = @value WHERE [Group] = 1 AND Item = 3"
-        Else
-            sql = "INSERT INTO cmnSecuritySettings([Group], Item, [Value]) VALUES(1, 3,@value)"
-        End If
+            dr = dt.Select("Item = 3")
+            If dr.Length > 0 Then
+                sql = "UPDATE cmnSecuritySettings SET [value] = @value WHERE [Group] = 1 AND Item = 3"
+            Else
+                sql = "INSERT INTO cmnSecuritySettings([Group], Item, [Value]) VALUES(1, 3,@value)"
+            End If
 
-        cm.Parameters.Clear()
-        cm.CommandText = sql
-        cm.Parameters.Add(New SqlParameter("@value", Val(txtExpiryInterval.Text)))
-        cm.ExecuteNonQuery()
+            cm.Parameters.Clear()
+            cm.CommandText = sql
+            cm.Parameters.Add(New SqlParameter("@value", Val(txtExpiryInterval.Text)))
+            cm.ExecuteNonQuery()
 
-        dr = dt.Select("Item = 4")
-        If dr.Length > 0 Then
-            sql = "UPDATE cmnSecuritySettings SET [value] = @value WHERE [Group] = 1 AND Item = 4"
-        Else
-            sql = "INSERT INTO cmnSecuritySettings([Group], Item, [Value]) VALUES(1, 4, @value)"
-        End If
+            dr = dt.Select("Item = 4")
+            If dr.Length > 0 Then
+                sql = "UPDATE cmnSecuritySettings SET [value] = @value WHERE [Group] = 1 AND Item = 4"
+            Else
+                sql = "INSERT INTO cmnSecuritySettings([Group], Item, [Value]) VALUES(1, 4, @value)"
+            End If
 
-        cm.Parameters.Clear()
-        cm.CommandText = sql
-        cm.Parameters.Add(New SqlParameter("@value", Val(chkAlphaNumeric.Checked)))
-        cm.ExecuteNonQuery()
+            cm.Parameters.Clear()
+            cm.CommandText = sql
+            cm.Parameters.Add(New SqlParameter("@value", Val(chkAlphaNumeric.Checked)))
+            cm.ExecuteNonQuery()
 
-        dr = dt.Select("Item = 5")
-        If dr.Length > 0 Then
-            sql = "UPDATE cmnSecuritySettings SET [value] = @value WHERE [Group] = 1 AND Item = 5"
-        Else
-            sql = "INSERT INTO cmnSecuritySettings([Group], Item, [Value]) VALUES(1, 5, @value)"
-        End If
+            dr = dt.Select("Item = 5")
+            If dr.Length > 0 Then
+                sql = "UPDATE cmnSecuritySettings SET [value] = @value WHERE [Group] = 1 AND Item = 5"
+            Else
+                sql = "INSERT INTO cmnSecuritySettings([Group], Item, [Value]) VALUES(1, 5, @value)"
+            End If
 
-        cm.Parameters.Clear()
-        cm.CommandText = sql
-        cm.Parameters.Add(New SqlParameter("@value", Val(chkUniquePassword.Checked)))
-        cm.ExecuteNonQuery()
-
-        cn.Close()
+            cm.Parameters.Clear()
+            cm.CommandText = sql
+            cm.Parameters.Add(New SqlParameter("@value", Val(chkUniquePassword.Checked)))
+            cm.ExecuteNonQuery()
+        Finally
+            ' An error on any save still closes the connection, so the next save can open it.
+            cn.Close()
+        End Try
 
     End Sub
 End Class

@@ -118,6 +118,8 @@ Public Class frmShrink
             "PRINT '*** Perform a full database backup ***' " & _
             "SET NOCOUNT OFF"
 
+            ' The script may run up to its 10 minutes, longer than a command's default 30 seconds.
+            cmd.CommandTimeout = 0
             cmd.ExecuteNonQuery()
             ' This is reached only when the script ran without error. CommonUser must already be
             ' set through CurrentUser.
@@ -146,9 +148,9 @@ Public Class frmShrink
             cmd.Connection = cnPririnor
             da.SelectCommand = cmd
             cnPririnor.Open()
-            ' The retry drops a DummyTrans table left by an interrupted run first; otherwise the
-            ' CREATE TABLE later in the same batch would fail on the existing table.
-            cmd.CommandText = "USE [" + txtDataBase.Text.Replace("]", "]]") + "] DROP TABLE [dbo].[DummyTrans];"
+            ' The retry drops a DummyTrans table left by an interrupted run first, when there is one;
+            ' otherwise the CREATE TABLE later in the same batch would fail on the existing table.
+            cmd.CommandText = "USE [" + txtDataBase.Text.Replace("]", "]]") + "] IF OBJECT_ID('[dbo].[DummyTrans]') IS NOT NULL DROP TABLE [dbo].[DummyTrans];"
 
             cmd.CommandText = cmd.CommandText & "SET NOCOUNT ON " & _
             "DECLARE @LogicalFileName sysname,@MaxMinutes INT,@NewSize INT " & _
@@ -190,6 +192,7 @@ Public Class frmShrink
             "PRINT '*** Perform a full database backup ***' " & _
             "SET NOCOUNT OFF"
 
+            cmd.CommandTimeout = 0
             cmd.ExecuteNonQuery()
             MessageBox.Show("Done")
         Catch ex As Exception

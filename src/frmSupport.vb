@@ -707,9 +707,10 @@ Public Class frmSupport
             accounting.AddTransactionDetail(156596, 2367, 1, "فاتورة 1097 بيع 141 MARK @ 16.79", "Invoice 1097 Selling - 141 - MARK @ 16.79", 96466, 1.0, trs)
             accounting.AddTransactionDetail(156596, 2367, 1, "فاتورة 1098 بيع 141 MARK @ 16.79", "Invoice 1098 Selling - 141 - MARK @ 16.79", 96467, 1.0, trs)
             accounting.AddTransactionDetail(156596, 2367, 1, "فاتورة 1099 بيع 141 MARK @ 16.79", "Invoice 1099 Selling - 141 - MARK @ 16.79", 96468, 1.0, trs)
+            Return True
         Catch ex As Exception
-            ' A failure shows the message and stops. Lines already added stay in trs until the
-            ' caller ends it.
+            ' A failure shows the message, stops and returns False. Lines already added stay in trs
+            ' until the caller ends it.
             MessageBox.Show(ex.Message)
         End Try
     End Function

@@ -100,17 +100,20 @@ Public Class frmUserAccessLevelsReport
         Next
         OldReport.Database.Tables("UserAccessLevels").SetDataSource(dsReports)
         If Common.clsCommon.SystemSettings.CurentLanguage = Utilities.clsLanguage.Language.English Then
-            ' The single quotes make the value a string literal in the Crystal formula.
-            OldReport.DataDefinition.FormulaFields.Item("Firm").Text = "'" & Common.clsCommon.SystemSettings.FirmEn & "'"
+            ' The single quotes make the value a string literal in the Crystal formula; a quote
+            ' inside it is doubled.
+            OldReport.DataDefinition.FormulaFields.Item("Firm").Text = "'" & Replace(Common.clsCommon.SystemSettings.FirmEn, "'", "''") & "'"
             OldReport.DataDefinition.FormulaFields.Item("ReportTitle").Text = "'User Access Levels'"
         Else
-            OldReport.DataDefinition.FormulaFields.Item("Firm").Text = "'" & Common.clsCommon.SystemSettings.Firm & "'"
+            OldReport.DataDefinition.FormulaFields.Item("Firm").Text = "'" & Replace(Common.clsCommon.SystemSettings.Firm, "'", "''") & "'"
             OldReport.DataDefinition.FormulaFields.Item("ReportTitle").Text = "'صلاحيات المستخدمين'"
         End If
         ' CurrentUser must be set before this button is clicked.
-        OldReport.DataDefinition.FormulaFields.Item("UserID").Text = "'" & CommonUser.UserId & "'"
+        OldReport.DataDefinition.FormulaFields.Item("UserID").Text = "'" & Replace(CommonUser.UserId, "'", "''") & "'"
 
         Me.CrystalReportViewer1.DisplayGroupTree = False
+        ' The report shown before is closed, so its engine resources are released.
+        If Me.CrystalReportViewer1.ReportSource IsNot Nothing Then CType(Me.CrystalReportViewer1.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportClass).Close()
         Me.CrystalReportViewer1.ReportSource = OldReport
         UsersDT.Clear()
     End Sub

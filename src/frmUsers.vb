@@ -223,9 +223,9 @@ Public Class frmUsers
     ''' written one by one, so an error stops the loop after earlier ones were already written.
     ''' </summary>
     Private Function AddOtherDataBaseUsers() As Boolean
+        Dim cn As New SqlClient.SqlConnection
         Try
             Dim cmd As New SqlClient.SqlCommand
-            Dim cn As New SqlClient.SqlConnection
             Dim dr As DataRow
             Dim dt1 As New DataTable
             dt1 = GetCurrentUserDetails(txtUserId.Text)
@@ -255,6 +255,9 @@ Public Class frmUsers
             End If
         Catch ex As Exception
             Throw ex
+        Finally
+            ' A database that fails leaves its connection open, so it is closed here.
+            cn.Close()
         End Try
     End Function
 
@@ -285,9 +288,9 @@ Public Class frmUsers
     ''' is not updated.
     ''' </summary>
     Private Function UpdateOtherDataBaseUsers() As Boolean
+        Dim cn As New SqlClient.SqlConnection
         Try
             Dim cmd As New SqlClient.SqlCommand
-            Dim cn As New SqlClient.SqlConnection
             Dim dr As DataRow
             Dim dt1 As New DataTable
             dt1 = GetCurrentUserDetails(txtUserId.Text)
@@ -317,6 +320,9 @@ Public Class frmUsers
             End If
         Catch ex As Exception
             Throw ex
+        Finally
+            ' A database that fails leaves its connection open, so it is closed here.
+            cn.Close()
         End Try
     End Function
 

@@ -229,9 +229,9 @@ Imports CrystalDecisions.Windows.Forms
         Dim day As Date = SomeDay()
         Dim sql As String = "INSERT INTO cmnSecurityActions (userId, userId1, system, procedurLevel, wordNumber, logDate, logDate1, IPAddress, computerName, sucessful) " &
             "VALUES (@u, @u1, @s, @l, 1, @d, @d, '10.0.0.9', 'PC', @ok)"
-        ' Users passed on the own rights, Journal Vouchers failed on admin's rights, then one after the period.
+        ' Users passed on the own rights, Journal Vouchers failed on admin's rights late on the to-day, then one after the period.
         Query(sql, "@u", id, "@u1", id, "@s", 1, "@l", 1, "@d", day.AddDays(1), "@ok", True)
-        Query(sql, "@u", id, "@u1", 1, "@s", 2, "@l", 2, "@d", day.AddDays(2), "@ok", False)
+        Query(sql, "@u", id, "@u1", 1, "@s", 2, "@l", 2, "@d", day.AddDays(3).AddHours(23.5), "@ok", False)
         Query(sql, "@u", id, "@u1", id, "@s", 1, "@l", 1, "@d", day.AddDays(9), "@ok", True)
         Dim last As Integer = Scalar("SELECT MAX(ID) FROM cmnUserActions")
 

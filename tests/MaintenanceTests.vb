@@ -25,10 +25,10 @@ Imports System.Reflection
         Assert.AreEqual(1, Actions("Shrink Data", lastId))
         Assert.IsFalse(Control(Of Button)(frm, "btnShrink").Enabled)
 
-        ' The first run dropped its work table, so a retry after it fails and says there is no need.
+        ' The first run dropped its work table; a retry after it shrinks again all the same.
         Control(Of Button)(frm, "btnRetry").PerformClick()
         Pump()
-        CollectionAssert.AreEqual({"Done", NoNeedToRetry}, Messages)
+        CollectionAssert.AreEqual({"Done", "Done"}, Messages)
         frm.Close()
     End Sub
 
@@ -43,6 +43,9 @@ Imports System.Reflection
         Pump()
         CollectionAssert.AreEqual({InUse}, Messages)
         Assert.IsTrue(Control(Of Button)(frm, "btnRetry").Enabled)
+        Control(Of Button)(frm, "btnRetry").PerformClick()
+        Pump()
+        CollectionAssert.AreEqual({InUse, NoNeedToRetry}, Messages)
         Assert.AreEqual(0, Actions("Shrink Data", lastId))
         frm.Close()
 

@@ -83,6 +83,17 @@
         frm = OpenFor("frmPrivilages", "cmbUsers", id)
         Assert.AreEqual({Accounts}, Items(frm, "lstAllowedSystems"))
         Assert.IsFalse(Control(Of CheckedListBox)(frm, "lstAllowedSystems").GetItemChecked(0), "inactive system shown unticked")
+
+        ' A save that fails (the row came in meanwhile) keeps the grant pending; once the row is gone, Save writes it.
+        Pick(frm, "lstDeniedSystems", Security)
+        Click(frm, "btnAllowSystem")
+        Query("INSERT INTO cmnPrivilages VALUES (@u, 1, '00000001', 1, NULL, 0)", "@u", id)
+        Click(frm, "btnSave")
+        StringAssert.Contains("PRIMARY KEY", Messages.Single())
+        Query("DELETE FROM cmnPrivilages WHERE [user] = @u AND system = 1", "@u", id)
+        Click(frm, "btnSave")
+        Assert.AreEqual("", Level("cmnPrivilages", "user", id, 1))
+        Assert.AreEqual(2, Audits("Grant Access to System for a User", "UserName=" & login & "۞System=" & Security))
         frm.Close()
     End Sub
 

@@ -79,6 +79,7 @@ Namespace Windows.Forms
             For Each field As FormulaFieldDefinition In report.DataDefinition.FormulaFields.Items
                 Dim lbl As New System.Windows.Forms.Label()
                 lbl.AutoSize = True
+                lbl.UseMnemonic = False
                 lbl.Name = "lbl" & field.Name
                 lbl.Text = FormulaValue(field.Text)
                 pnlFormulas.Controls.Add(lbl)
@@ -89,11 +90,12 @@ Namespace Windows.Forms
         End Sub
 
         ''' <summary>
-        ''' The value of a string-literal formula: the text without its surrounding single quotes.
+        ''' The value of a string-literal formula: the text without its surrounding single quotes,
+        ''' a doubled quote inside read as one.
         ''' </summary>
         Private Shared Function FormulaValue(ByVal text As String) As String
             If text.Length >= 2 AndAlso text.StartsWith("'") AndAlso text.EndsWith("'") Then
-                Return text.Substring(1, text.Length - 2)
+                Return text.Substring(1, text.Length - 2).Replace("''", "'")
             End If
             Return text
         End Function

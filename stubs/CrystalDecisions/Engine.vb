@@ -24,6 +24,15 @@ Namespace CrystalReports.Engine
             End Get
         End Property
 
+        ''' <summary>
+        ''' Closes the report: its tables let go of their data.
+        ''' </summary>
+        Public Sub Close()
+            For Each t As Table In m_Database.Tables.Items
+                t.SetDataSource(CType(Nothing, DataTable))
+            Next
+        End Sub
+
     End Class
 
     ''' <summary>

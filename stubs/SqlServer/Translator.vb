@@ -550,6 +550,11 @@ Friend Class Translator
                 Return New TExpr("ts_getdate()", TypeInfo.DateTime, False)
             Case "DB_NAME"
                 Return New TExpr(Param(Db.Name), TypeInfo.SysName)
+            Case "OBJECT_ID"
+                ' A table of the current database: its row in SQLite's catalog; else NULL.
+                Dim t As TableInfo = Db.FindTable(DirectCast(ps(0), StringLiteral).Value.Split("."c).Last().Trim("["c, "]"c))
+                If t Is Nothing Then Return New TExpr("NULL", TypeInfo.Int) With {.IsNullLiteral = True}
+                Return New TExpr("(SELECT rowid FROM sqlite_master WHERE name = " & Param(t.Name) & ")", TypeInfo.Int)
             Case "SCOPE_IDENTITY"
                 Return New TExpr(Param(If(sess.LastIdentity, CObj(DBNull.Value))), TypeInfo.Identity)
             Case "ISNULL"

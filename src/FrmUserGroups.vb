@@ -14,7 +14,7 @@ Partial Public Class frmUserGroups
 
     Private ClsL As New Utilities.clsLanguage
     Const FrmID As Int16 = 4
-    Private Sub frmUsers_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmUserGroups_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Try
             ' The password is added to the configured connection string here, so this must run

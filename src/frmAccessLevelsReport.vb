@@ -70,7 +70,7 @@ Public Class frmAccessLevelsReport
 
     End Sub
 
-    Private Sub frmBankAccountsRep_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAccessLevelsReport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
 
             ' The password from SystemSettings is appended to the configured connection string

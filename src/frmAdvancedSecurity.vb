@@ -98,7 +98,7 @@ Public Class frmAdvancedSecurity
         End Try
     End Sub
 
-    Private Sub Browe(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtNode.KeyDown
+    Private Sub txtNode_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtNode.KeyDown
         If e.Control AndAlso e.KeyCode = Keys.F Then
             Dim BrowserInfo As New Common.clsBrowserItems
             Dim ds As New DataSet

@@ -116,9 +116,9 @@ Partial Public Class frmAdvancedSecurityPA
     End Sub
 
     ''' <summary>
-    ''' This runs on Leave, not on every keystroke. The name is looked up once focus moves away.
+    ''' The name is looked up once focus moves away, not on every keystroke.
     ''' </summary>
-    Private Sub txtPortfolio_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPortfolio.Leave
+    Private Sub txtPortfolio_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPortfolio.Leave
         Try
             If txtPortfolio.Text <> "" Then
                 ' Non-numeric input clears the name, which blocks saving.

@@ -58,7 +58,7 @@ Public Class frmAdvancedSecurityST
         End Try
     End Sub
 
-    Private Sub Browe(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtAccount.KeyDown
+    Private Sub txtAccount_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtAccount.KeyDown
 
         If e.Control = True AndAlso e.KeyCode = Keys.F Then
             Dim clsItem As New clsBrowserItems

@@ -10,7 +10,7 @@ Public Class frmEntryLogFiles
         End Set
     End Property
 
-    Private Sub frmEntryLog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmEntryLogFiles_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         cnPririnor.ConnectionString &= ";password=" & Common.clsCommon.SystemSettings.DataSourcePassword
 
         daTables.Fill(dsTables)

@@ -115,7 +115,7 @@ Public Class frmGroupAccessLevelsReport
         dt.Clear()
     End Sub
 
-    Private Sub frmBankAccountsRep_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmGroupAccessLevelsReport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' The password is kept apart from the configured connection string and appended
             ' once when the form loads.

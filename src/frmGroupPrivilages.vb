@@ -28,7 +28,7 @@ Partial Public Class frmGroupPrivilages
 
     End Sub
 
-    Private Sub frmPrivilages_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmGroupPrivilages_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' This must run before the first Fill below, because the password comes from system
         ' settings and not from the configured value.
         cnPririnor.ConnectionString += ";password=" & Common.clsCommon.SystemSettings.DataSourcePassword
@@ -60,7 +60,7 @@ Partial Public Class frmGroupPrivilages
         cmbGroups.ValueMember = "id"
         ' The handler is called directly so the first group's systems are shown without waiting
         ' for a selection change.
-        cmbUsers_SelectedIndexChanged(sender, e)
+        cmbGroups_SelectedIndexChanged(sender, e)
     End Sub
 
     Private Sub FillSystemList(ByVal group As Integer)
@@ -265,7 +265,7 @@ Partial Public Class frmGroupPrivilages
     ''' The combo fires this while DataSource is being bound, before ValueMember is set, and
     ''' SelectedValue is then not a number.
     ''' </summary>
-    Private Sub cmbUsers_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbGroups.SelectedIndexChanged
+    Private Sub cmbGroups_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbGroups.SelectedIndexChanged
         If Not IsNumeric(cmbGroups.SelectedValue) Then Exit Sub
         ' The tables are reloaded from the database, so unsaved moves for the previous group are
         ' dropped. The log rows are cleared to match.

@@ -27,7 +27,7 @@ Public Class frmMaintenance
     End Enum
     Dim CommonUser As Common.clsSecurity
     Private clsCom As New Common.clsCommon
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConnect.Click
+    Private Sub btnConnect_SetConnectionString(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConnect.Click
 
         con.ConnectionString = "data source=.;initial catalog=master;user id=sa; password=" & txtConnect.Text
 
@@ -35,8 +35,9 @@ Public Class frmMaintenance
     End Sub
 
     ''' <summary>
-    ''' Changes the sa password from the typed value to the one in settings. Button1_Click also
-    ''' handles this click and sets the connection string used here.
+    ''' Changes the sa password from the typed value to the one in settings.
+    ''' btnConnect_SetConnectionString also handles this click and sets the connection string used
+    ''' here.
     ''' </summary>
     Private Sub btnConnect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConnect.Click
         Try
@@ -61,12 +62,12 @@ Public Class frmMaintenance
         End Try
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
+    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
 
         Me.Close()
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBackup.Click
+    Private Sub btnBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBackup.Click
         Try
             ShrinkBackupMe(ActionType.BacckUp)
         Catch ex As Exception

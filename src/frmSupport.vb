@@ -758,7 +758,7 @@ Public Class frmSupport
     ''' This fills the three read-only boxes from cmnSettings Group 8, Items 1 to 3: database name,
     ''' data file and log file. txtDataBase then names the database for backup and restore.
     ''' </summary>
-    Private Sub frmUpdate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSupport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim sec As New AppSettings.clsSecurity
         sec.Developer = "Pririnor Soft Developer"
 
@@ -809,7 +809,7 @@ Public Class frmSupport
     ''' <summary>
     ''' This shows frmShrink modally and gives it the same user as this form.
     ''' </summary>
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShrink.Click
+    Private Sub btnShrink_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShrink.Click
         Dim frm As frmShrink
         frm = New frmShrink
         frm.CurrentUser = Me.CommonUser

@@ -117,7 +117,7 @@ Public Class frmUserAccessLevelsReport
         Me.CrystalReportViewer1.ReportSource = OldReport
         UsersDT.Clear()
     End Sub
-    Private Sub frmBankAccountsRep_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmUserAccessLevelsReport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' The password is appended at load, before any adapter opens the connection.
             Me.cnPririnor.ConnectionString &= ";password=" & Common.clsCommon.SystemSettings.DataSourcePassword

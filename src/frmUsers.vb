@@ -91,7 +91,7 @@ Public Class frmUsers
 
     End Sub
 
-    Private Sub frmUsers_Saving(ByRef Cacel As Boolean) Handles Me.Saving
+    Private Sub frmUsers_Saving(ByRef Cancel As Boolean) Handles Me.Saving
         ' A new user's first password is their encrypted login name. Existing users keep the bound
         ' password unchanged on save.
         If newUser Then lblPassword.Text = CurrentUser.Encrypt(txtUserId.Text)

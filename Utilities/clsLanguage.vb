@@ -5,10 +5,7 @@ Public Class clsLanguage
 
     Public Enum Language
         Arabic = 0
-        Ar = 0
-        Arebic = 0
         English = 1
-        En = 1
     End Enum
 
     Public Enum PortfolioForms

@@ -21,7 +21,7 @@ Partial Public Class frmUserGroups
             ' before MoveFirst opens the connection.
             cnPririnor.ConnectionString &= ";password=" & SystemSettings.DataSourcePassword
             ' Only English needs converting; the designer texts and hints are already Arabic.
-            If SystemSettings.CurentLanguage = Utilities.clsLanguage.Language.en Then
+            If SystemSettings.CurentLanguage = Utilities.clsLanguage.Language.English Then
                 ClsL.CurrentLanguage = SystemSettings.CurentLanguage
                 ClsL.SystemNo = 20000
                 ClsL.CurrentForm = FrmID

@@ -76,7 +76,7 @@ Public Class frmAdvancedSecurityST
                 dtAcc.ImportRow(drA)
             Next
 
-            If clsCommon.SystemSettings.CurentLanguage = Utilities.clsLanguage.Language.AR Then
+            If clsCommon.SystemSettings.CurentLanguage = Utilities.clsLanguage.Language.Arabic Then
                 ' Renamed before removal, while the columns still sit at indexes 0 and 8.
                 dtAcc.Columns(8).ColumnName = "رقم الحساب"
                 dtAcc.Columns(0).ColumnName = "اسم الحساب"
@@ -195,7 +195,7 @@ Public Class frmAdvancedSecurityST
         If mode <> UpdateMode.Delete Then
             ' Every rejected account clears lblAccountName, so an empty name cancels the save.
             If Me.lblAccountName.Text = "" Then
-                If clsCommon.SystemSettings.CurentLanguage = Utilities.clsLanguage.Language.AR Then
+                If clsCommon.SystemSettings.CurentLanguage = Utilities.clsLanguage.Language.Arabic Then
                     errProv.SetError(Me.txtAccount, "ادخل رقم الحساب")
                 Else
                     errProv.SetError(Me.txtAccount, "Insert A Valid Account")

@@ -28,7 +28,7 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
     Private Sub frmPrivilages_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The password is appended at load, so no query may run before this line.
         cnPririnor.ConnectionString &= ";password=" & SystemSettings.DataSourcePassword
-        If SystemSettings.CurentLanguage = clsLanguage.Language.En Then
+        If SystemSettings.CurentLanguage = clsLanguage.Language.English Then
             ClsL.CurrentLanguage = SystemSettings.CurentLanguage
             ClsL.SystemNo = 20000
             ClsL.CurrentForm = FrmID
@@ -71,14 +71,14 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
             Dim [rows] As DataRow() = dtPrivilages.Select("user = " & CStr(user) & " AND system = " & dtSystems.Rows(i)(0))
             If [rows].Length = 0 Then
                 dtDeniedSystems.ImportRow(dtSystems.Rows(i))
-                If SystemSettings.CurentLanguage = clsLanguage.Language.Ar Then
+                If SystemSettings.CurentLanguage = clsLanguage.Language.Arabic Then
                     lstDeniedSystems.Items.Add(dtSystems.Rows(i)(1))
                 Else
                     lstDeniedSystems.Items.Add(dtSystems.Rows(i)(2))
                 End If
             Else
                 dtAllowedSystems.ImportRow(dtSystems.Rows(i))
-                If SystemSettings.CurentLanguage = clsLanguage.Language.Ar Then
+                If SystemSettings.CurentLanguage = clsLanguage.Language.Arabic Then
                     lstAllowedSystems.Items.Add(dtSystems.Rows(i)(1), [rows](0)(3))
                 Else
                     lstAllowedSystems.Items.Add(dtSystems.Rows(i)(2), [rows](0)(3))
@@ -109,14 +109,14 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
             ' Inactive procedures appear in neither list.
             If CBool(Procedures(i)("Active")) Then
                 If clsSec.PassLevel(accesslevel, CDbl(Procedures(i)(3)), CInt(Procedures(i)(4))) Then
-                    If SystemSettings.CurentLanguage = clsLanguage.Language.Ar Then
+                    If SystemSettings.CurentLanguage = clsLanguage.Language.Arabic Then
                         lstAllowedProcedures.Items.Add(Procedures(i)(1))
                     Else
                         lstAllowedProcedures.Items.Add(Procedures(i)(2))
                     End If
                     dtAllowedProcedures.ImportRow(Procedures(i))
                 Else
-                    If SystemSettings.CurentLanguage = clsLanguage.Language.Ar Then
+                    If SystemSettings.CurentLanguage = clsLanguage.Language.Arabic Then
                         lstDeniedProcedures.Items.Add(Procedures(i)(1))
                     Else
                         lstDeniedProcedures.Items.Add(Procedures(i)(2))
@@ -245,7 +245,7 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
         ' While DataSource is being bound, SelectedValue can briefly be a row object rather than
         ' an id, so non-numeric values are ignored.
         If Not IsNumeric(cmbUsers.SelectedValue) Then Exit Sub
-        If SystemSettings.CurentLanguage = clsLanguage.Language.Ar Then
+        If SystemSettings.CurentLanguage = clsLanguage.Language.Arabic Then
             lblUserName.Text = dtUsers.Rows(cmbUsers.SelectedIndex)("fullNameAr")
         Else
             lblUserName.Text = dtUsers.Rows(cmbUsers.SelectedIndex)("fullNameEn")
@@ -462,10 +462,10 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
             Dim [rows] As DataRow() = dtPrivilages.Select("user = " & cmbUsers.SelectedValue & " AND system = " & dtSystems.Rows(i)(0))
             If [rows].Length = 0 Then
                 dtDeniedSystems.ImportRow(dtSystems.Rows(i))
-                lstDeniedSystems.Items.Add(dtSystems.Rows(i)(IIf(SystemSettings.CurentLanguage = clsLanguage.Language.Ar, 1, 2)))
+                lstDeniedSystems.Items.Add(dtSystems.Rows(i)(IIf(SystemSettings.CurentLanguage = clsLanguage.Language.Arabic, 1, 2)))
             Else
                 dtAllowedSystems.ImportRow(dtSystems.Rows(i))
-                lstAllowedSystems.Items.Add(dtSystems.Rows(i)(IIf(SystemSettings.CurentLanguage = clsLanguage.Language.Ar, 1, 2)), [rows](0)(3))
+                lstAllowedSystems.Items.Add(dtSystems.Rows(i)(IIf(SystemSettings.CurentLanguage = clsLanguage.Language.Arabic, 1, 2)), [rows](0)(3))
             End If
         Next
         lstDeniedProcedures.Items.Clear()
@@ -487,7 +487,7 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
             cm.CommandText = "SELECT * FROM cmnUserGroups"
             da.Fill(dtGroups)
             cmbGroups.DataSource = dtGroups
-            If SystemSettings.CurentLanguage = clsLanguage.Language.Ar Then
+            If SystemSettings.CurentLanguage = clsLanguage.Language.Arabic Then
                 cmbGroups.DisplayMember = "GroupNameAr"
             Else
                 cmbGroups.DisplayMember = "GroupNameEn"
@@ -507,7 +507,7 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
             Dim bItems() As Common.clsBrowserItems
             Dim Width() As Int32 = {250, 100}
             Dim CmboName As String = ""
-            If SystemSettings.CurentLanguage = clsLanguage.Language.Ar Then
+            If SystemSettings.CurentLanguage = clsLanguage.Language.Arabic Then
 
                 ' This lists every active function with its system, for lookup only. Nothing from
                 ' the browse result is used.

@@ -108,7 +108,7 @@ Public Class frmUsers
     Private Sub btnResetPassword_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetPassword.Click
         Try
             Dim pass As String
-            If clsCommon.SystemSettings.CurentLanguage = 0 Then
+            If clsCommon.SystemSettings.CurentLanguage = Language.Arabic Then
                 pass = InputBox("ادخل كلمة المرور الجديد")
             Else
                 pass = InputBox("Enter the new password")

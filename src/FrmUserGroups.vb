@@ -1,6 +1,5 @@
 Imports System.Data.SqlClient
 Imports Common.clsCommon
-Imports Utilities.Validation
 Partial Public Class frmUserGroups
     Inherits Common.frmDataEntry
 

@@ -27,8 +27,7 @@ Public Class frmAccessLevelsReport
     End Property
 
     Private Sub btnOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOk.Click
-        Dim rptAccessLevels As ReportClass = New ReportClass()
-        Dim rptDataTable As DataTable = New DataTable
+        Dim rptAccessLevels As ReportClass
         rptAccessLevels = New rptAccessLevels()
         ' Only the filtered query adds @system, so parameters from an earlier click are removed
         ' first; otherwise a second filtered run would add @system again.
@@ -66,7 +65,6 @@ Public Class frmAccessLevelsReport
         ' The report shown before is closed, so its engine resources are released.
         If CrystalReportViewer1.ReportSource IsNot Nothing Then CType(CrystalReportViewer1.ReportSource, ReportClass).Close()
         CrystalReportViewer1.ReportSource = rptAccessLevels
-        rptDataTable.Clear()
 
     End Sub
 

@@ -21,7 +21,7 @@ Public Class frmGroupAccessLevelsReport
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
 
-        Dim MyReport As New ReportClass
+        Dim MyReport As ReportClass
         Dim dt As New DataTable
         Dim acl As Common.clsSecurity
         acl = New Common.clsSecurity
@@ -62,18 +62,18 @@ Public Class frmGroupAccessLevelsReport
 
         Dim drResult As DataRow
         Dim drNew As DataRow
-        Dim dt2 As New DataTable
+        Dim dtAccessLevels As New DataTable
         ' This lookup query takes no parameters, so the filter parameters are dropped before
         ' it runs.
         Me.daReport.SelectCommand.CommandText = "SELECT * FROM cmnAccessLevels"
         Me.daReport.SelectCommand.Parameters.Clear()
-        Me.daReport.Fill(dt2)
+        Me.daReport.Fill(dtAccessLevels)
         ' The report table is emptied so rows from an earlier click do not pile up.
         Me.dsReports.Tables("GroupAccessLevels").Clear()
         Dim i As Integer
         For Each drResult In dt.Rows
             ' The row's system value is written into the filter text as a literal.
-            Dim dra() As DataRow = dt2.Select("system = " & drResult("system"))
+            Dim dra() As DataRow = dtAccessLevels.Select("system = " & drResult("system"))
             For i = 0 To dra.Length - 1
                 ' cmnAccessLevels is read by column position from SELECT *, so Item(1) to
                 ' Item(4) depend on the table's column order.

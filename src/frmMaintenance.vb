@@ -253,7 +253,6 @@ Public Class frmMaintenance
 
             clsCom.Connection = cnPririnor
             Dim dt As New DataTable
-            clsCom.Connection = cnPririnor
             dt = clsCom.GetSettings(8, Common.clsCommon.SystemSettings.DefaultMarketID, 0, Nothing, False, True)
             ' With no settings rows, Shrink is disabled and the boxes stay empty.
             If dt.Rows.Count = 0 Then

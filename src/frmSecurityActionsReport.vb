@@ -129,7 +129,7 @@ Public Class frmSecurityActionsReport
             daReports.SelectCommand.CommandText = Sql
             Me.dsReports.cmnSecurityActions.Clear()
             daReports.Fill(Me.dsReports.cmnSecurityActions)
-            Dim Report As New ReportClass
+            Dim Report As ReportClass
             Report = New rptSecurityActionsReport
             Report.Database.Tables("cmnSecurityActions").SetDataSource(Me.dsReports.cmnSecurityActions)
             If Common.clsCommon.SystemSettings.CurentLanguage = Utilities.clsLanguage.Language.Arabic Then

@@ -25,7 +25,6 @@ Public Class frmShrink
         txtLogFile.Enabled = False
         btnRetry.Enabled = False
 
-        Dim transaction As SqlTransaction
         Try
             Dim cmdSettings As New SqlCommand
             cmdSettings.Connection = cnPririnor
@@ -51,9 +50,6 @@ Public Class frmShrink
             End If
             dr.Close()
         Catch ex As Exception
-            If Not transaction Is Nothing Then
-                transaction.Rollback()
-            End If
             MessageBox.Show(ex.Message)
         Finally
             ' The connection is closed even when a read fails. Values already loaded stay in their
@@ -62,13 +58,9 @@ Public Class frmShrink
         End Try
     End Sub
     Private Sub btnShrink_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShrink.Click
-        Dim transaction As SqlTransaction
         Try
-            Dim dt As New DataTable
-            Dim da As New SqlDataAdapter
             Dim cmd As New SqlCommand
             cmd.Connection = cnPririnor
-            da.SelectCommand = cmd
             cnPririnor.Open()
 
             ' Names are pasted into the script: "]" is doubled inside the brackets and "'" inside
@@ -126,9 +118,6 @@ Public Class frmShrink
             CommonUser.AddLogFile(Me, CommonUser, Nothing)
             MessageBox.Show("Done")
         Catch ex As Exception
-            If Not transaction Is Nothing Then
-                transaction.Rollback()
-            End If
             MessageBox.Show("البيانات في حالة استخدام او ان الجهاز لا يستطيع الوصول للجهاز الموجود عليه البيانات الرجاء،الضغط على إعادة المحاولة", "معلومة", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             cnPririnor.Close()
@@ -140,13 +129,9 @@ Public Class frmShrink
     End Sub
 
     Private Sub btnRetry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRetry.Click
-        Dim transaction As SqlTransaction
         Try
-            Dim dt As New DataTable
-            Dim da As New SqlDataAdapter
             Dim cmd As New SqlCommand
             cmd.Connection = cnPririnor
-            da.SelectCommand = cmd
             cnPririnor.Open()
             ' The retry drops a DummyTrans table left by an interrupted run first, when there is one;
             ' otherwise the CREATE TABLE later in the same batch would fail on the existing table.
@@ -196,9 +181,6 @@ Public Class frmShrink
             cmd.ExecuteNonQuery()
             MessageBox.Show("Done")
         Catch ex As Exception
-            If Not transaction Is Nothing Then
-                transaction.Rollback()
-            End If
             MessageBox.Show("لاداعي ان تقوم بإعادة المحاولة اذا ظهرت لك رسالة الانتهاء بالمرحلة الاولى", "معلومة", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Finally
             cnPririnor.Close()

@@ -53,20 +53,12 @@ Public Class frmSupport
     ''' connection does nothing.
     ''' </summary>
     Private Sub btnBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBackUp.Click
-        Dim Sql As SqlTransaction
         Try
-            Dim Model As DataTable
-            Dim ad As SqlDataAdapter
             Dim cmd As SqlCommand
-            Dim Reader As SqlDataReader
-            Dim str As String
             Try
-                Model = New DataTable
-                ad = New SqlDataAdapter
                 cmd = New SqlCommand
 
                 cmd.Connection = cnPririnor
-                ad.SelectCommand = cmd
                 cnPririnor.Open()
 
 
@@ -91,9 +83,6 @@ Public Class frmSupport
                 Me.CommonUser.AddLogFile(Me, Me.CommonUser, Nothing)
                 MessageBox.Show("Back Up Complete", "BackUp", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Catch ex As Exception
-                If Not Sql Is Nothing Then
-                    Sql.Rollback()
-                End If
                 MessageBox.Show(ex.Message)
             End Try
         Finally
@@ -766,7 +755,6 @@ Public Class frmSupport
         ' This replaces the string set in InitializeComponent with the configured one plus the
         ' password from AppSettings.clsSecurity. Every later Open on cnPririnor uses it.
         cnPririnor.ConnectionString = cnstr & ";password=" & sec.DataSourcePassword
-        Dim Sql As SqlTransaction
         Try
             Dim cmd As New SqlCommand
             cmd.Connection = cnPririnor
@@ -797,9 +785,6 @@ Public Class frmSupport
             dr.Close()
 
         Catch ex As Exception
-            If Not Sql Is Nothing Then
-                Sql.Rollback()
-            End If
             MessageBox.Show(ex.Message)
         Finally
             cnPririnor.Close()
@@ -824,20 +809,12 @@ Public Class frmSupport
     ''' the outer Finally on every path.
     ''' </summary>
     Private Sub btnRestor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRestor.Click
-        Dim Sql As SqlTransaction
         Try
-            Dim Model As DataTable
-            Dim ad As SqlDataAdapter
             Dim cmd As SqlCommand
-            Dim Reader As SqlDataReader
-            Dim str As String
             Try
-                Model = New DataTable
-                ad = New SqlDataAdapter
                 cmd = New SqlCommand
 
                 cmd.Connection = cnPririnor
-                ad.SelectCommand = cmd
                 cnPririnor.Open()
 
                 ' REPLACE overwrites the existing database even when the backup was taken from a
@@ -855,9 +832,6 @@ Public Class frmSupport
                 Me.CommonUser.AddLogFile(Me, Me.CommonUser, Nothing)
                 MessageBox.Show("Restore Complete", "Restore", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Catch ex As Exception
-                If Not Sql Is Nothing Then
-                    Sql.Rollback()
-                End If
                 MessageBox.Show(ex.Message)
             End Try
         Finally

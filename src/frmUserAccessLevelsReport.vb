@@ -21,14 +21,14 @@ Public Class frmUserAccessLevelsReport
         End Set
     End Property
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
-        Dim OldReport As New CrystalDecisions.CrystalReports.Engine.ReportClass
+        Dim MyReport As CrystalDecisions.CrystalReports.Engine.ReportClass
         Dim UsersDT As New DataTable
         Dim clsSecurity As New Common.clsSecurity
         Dim i As Integer
         Dim DR As DataRow
         Dim rsDR() As DataRow
         Dim str As String
-        OldReport = New rptUserAccessLevels
+        MyReport = New rptUserAccessLevels
         ' The adapter's command is reused on every click, so earlier @user or @system parameters
         ' must be removed before this query is built.
         daReport.SelectCommand.Parameters.Clear()
@@ -98,23 +98,23 @@ Public Class frmUserAccessLevelsReport
                 End If
             Next
         Next
-        OldReport.Database.Tables("UserAccessLevels").SetDataSource(dsReports)
+        MyReport.Database.Tables("UserAccessLevels").SetDataSource(dsReports)
         If Common.clsCommon.SystemSettings.CurentLanguage = Utilities.clsLanguage.Language.English Then
             ' The single quotes make the value a string literal in the Crystal formula; a quote
             ' inside it is doubled.
-            OldReport.DataDefinition.FormulaFields.Item("Firm").Text = "'" & Replace(Common.clsCommon.SystemSettings.FirmEn, "'", "''") & "'"
-            OldReport.DataDefinition.FormulaFields.Item("ReportTitle").Text = "'User Access Levels'"
+            MyReport.DataDefinition.FormulaFields.Item("Firm").Text = "'" & Replace(Common.clsCommon.SystemSettings.FirmEn, "'", "''") & "'"
+            MyReport.DataDefinition.FormulaFields.Item("ReportTitle").Text = "'User Access Levels'"
         Else
-            OldReport.DataDefinition.FormulaFields.Item("Firm").Text = "'" & Replace(Common.clsCommon.SystemSettings.Firm, "'", "''") & "'"
-            OldReport.DataDefinition.FormulaFields.Item("ReportTitle").Text = "'صلاحيات المستخدمين'"
+            MyReport.DataDefinition.FormulaFields.Item("Firm").Text = "'" & Replace(Common.clsCommon.SystemSettings.Firm, "'", "''") & "'"
+            MyReport.DataDefinition.FormulaFields.Item("ReportTitle").Text = "'صلاحيات المستخدمين'"
         End If
         ' CurrentUser must be set before this button is clicked.
-        OldReport.DataDefinition.FormulaFields.Item("UserID").Text = "'" & Replace(CommonUser.UserId, "'", "''") & "'"
+        MyReport.DataDefinition.FormulaFields.Item("UserID").Text = "'" & Replace(CommonUser.UserId, "'", "''") & "'"
 
         Me.CrystalReportViewer1.DisplayGroupTree = False
         ' The report shown before is closed, so its engine resources are released.
         If Me.CrystalReportViewer1.ReportSource IsNot Nothing Then CType(Me.CrystalReportViewer1.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportClass).Close()
-        Me.CrystalReportViewer1.ReportSource = OldReport
+        Me.CrystalReportViewer1.ReportSource = MyReport
         UsersDT.Clear()
     End Sub
     Private Sub frmUserAccessLevelsReport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -273,7 +273,6 @@ Public Class frmUsers
             cmd.CommandText = "SELECT cmnUsers.* FROM cmnUsers WHERE (userId = @userId)"
             cmd.Parameters.Add("@userId", UserID)
             da.SelectCommand = cmd
-            da.SelectCommand = cmd
             da.Fill(dt)
 
             Return dt

@@ -30,7 +30,7 @@ Partial Public Class frmAdvancedSecurityPA
             clsCom.Connection = cn
             clsP.Connection = cn
             'Setting The Command Text
-            daTypes.SelectCommand.CommandText = "SELECT ID, NameAr, NameEn FROM cmnAdvancedSecurityTypes Where ID=" & 4 & " OR ID=" & 2
+            daTypes.SelectCommand.CommandText = "SELECT ID, NameAr, NameEn FROM cmnAdvancedSecurityTypes Where ID=4 OR ID=2"
             'Filling the users datatable
             daUsers.Fill(dsLookup, "cmnUsers_L")
             'Filling the Types
@@ -89,7 +89,7 @@ Partial Public Class frmAdvancedSecurityPA
             BrowserItems.BrowserDataSource += "cmnUsers ON cmnAdvancedSecurity.[User] = cmnUsers.id INNER JOIN cmnAdvancedSecurityTypes ON cmnAdvancedSecurity.Type = cmnAdvancedSecurityTypes.ID "
             ' These two type IDs must match the filter set on daTypes at load, so the browser
             ' lists only the types the combo offers.
-            BrowserItems.BrowserDataSource += "WHERE cmnAdvancedSecurity.Type = " & 4 & " OR cmnAdvancedSecurity.Type=" & 2
+            BrowserItems.BrowserDataSource += "WHERE cmnAdvancedSecurity.Type = 4 OR cmnAdvancedSecurity.Type=2"
 
             'Initializing the feilds
             BrowserItems.BrowserColumnsWidth = BrowserColumnsWidth

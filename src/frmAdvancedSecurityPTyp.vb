@@ -21,7 +21,7 @@ Public Class frmAdvancedSecurityPTyp
 
             ' Limits the type list to type 3; the browser query filters on the same value, so
             ' change both together.
-            daTypes.SelectCommand.CommandText = "SELECT ID, NameAr, NameEn FROM cmnAdvancedSecurityTypes Where ID=" & 3
+            daTypes.SelectCommand.CommandText = "SELECT ID, NameAr, NameEn FROM cmnAdvancedSecurityTypes Where ID=3"
             ' No mapping matches cmnUsers_L, so the table keeps that name, which is the name
             ' cmbUsers binds to.
             daUsers.Fill(dsLookup, "cmnUsers_L")
@@ -70,7 +70,7 @@ Public Class frmAdvancedSecurityPTyp
 
             Item.BrowserDataSource = "SELECT cmnAdvancedSecurity.ID, cmnUsers.userId as [المستخدم], cmnUsers.fullNameAr as [اسم المستخدم], prtPortfolioTypes.DescriptionAr as [نوع المحفظة] "
             Item.BrowserDataSource += "FROM cmnAdvancedSecurity INNER JOIN prtPortfolioTypes ON cmnAdvancedSecurity.[Value] = prtPortfolioTypes.PorfolioType INNER JOIN "
-            Item.BrowserDataSource += "cmnUsers ON cmnAdvancedSecurity.[User] = cmnUsers.id WHERE cmnAdvancedSecurity.Type = " & 3
+            Item.BrowserDataSource += "cmnUsers ON cmnAdvancedSecurity.[User] = cmnUsers.id WHERE cmnAdvancedSecurity.Type = 3"
 
             Item.BrowserColumnsWidth = DataColumnWidths
             Item.ComboItem = ComboItem

@@ -33,12 +33,12 @@ Public Class frmAdvancedSecurityST
             ' Row 0's Value gives the number of account levels, which selects the deepest level
             ' table in the browser below.
             Dim intCountLevels As Integer = CInt(clsCom.GetSettings(4, 1, 2, Nothing, False, True).Rows(0).Item("Value"))
-            clsacc = New clsAccounts(CInt(intCountLevels), cnPririnor, CDate(Now.Date.ToShortDateString), "/", 1, 0, 0, False, Nothing, 0, False, 0, 0, False, 0, False, False)
+            clsacc = New clsAccounts(intCountLevels, cnPririnor, CDate(Now.Date.ToShortDateString), "/", 1, 0, 0, False, Nothing, 0, False, 0, 0, False, 0, False, False)
             dtCustomerNodes = clsCom.GetCustomersNodes(1, Nothing)
 
             ' Only category 5 is offered; the browser query filters on the same Type value, so
             ' change both together.
-            daTypes.SelectCommand.CommandText = "SELECT ID, NameAr, NameEn FROM cmnAdvancedSecurityTypes Where ID=" & 5
+            daTypes.SelectCommand.CommandText = "SELECT ID, NameAr, NameEn FROM cmnAdvancedSecurityTypes Where ID=5"
             daUsers.Fill(dsLookup, "cmnUsers_L")
             daTypes.Fill(dsLookup)
             Me.TableName = "cmnAdvancedSecurity_select"
@@ -166,7 +166,7 @@ Public Class frmAdvancedSecurityST
             Dim cmbItem As String = ""
             clsItem.BrowserDataSource = "SELECT cmnAdvancedSecurity.ID, cmnUsers.userId as [المستخدم], cmnUsers.fullNameAr as [اسم المستخدم], accAccounts.NameAr as [اسم الحساب] "
             clsItem.BrowserDataSource += "FROM cmnAdvancedSecurity INNER JOIN accAccounts ON cmnAdvancedSecurity.[Value] = accAccounts.Account INNER JOIN "
-            clsItem.BrowserDataSource += "cmnUsers ON cmnAdvancedSecurity.[User] = cmnUsers.id WHERE cmnAdvancedSecurity.Type = " & 5
+            clsItem.BrowserDataSource += "cmnUsers ON cmnAdvancedSecurity.[User] = cmnUsers.id WHERE cmnAdvancedSecurity.Type = 5"
             clsItem.BrowserColumnsWidth = ColsWidth
             clsItem.ComboItem = cmbItem
             Dim brwItems(0) As clsBrowserItems

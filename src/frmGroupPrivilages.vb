@@ -107,17 +107,17 @@ Partial Public Class frmGroupPrivilages
         dtAllowedProcedures = dtAccessLevels.Clone
         dtDeniedProcedures = dtAccessLevels.Clone
         Dim i As Integer = 0
-        Dim likGroup As String
-        ' Column 2 is accessLevel. When the group has no row for this system, likGroup stays
+        Dim accessLevel As String
+        ' Column 2 is accessLevel. When the group has no row for this system, accessLevel stays
         ' Nothing and is passed as that to PassLevel.
         Dim ar As DataRow() = dtPrivilages.Select("group = " & group & " AND system = " & sys)
         If Not ar.Length = 0 Then
-            likGroup = ar(0).Item(2)
+            accessLevel = ar(0).Item(2)
         End If
 
         ar = dtAccessLevels.Select("system = " & sys)
         Do While i <= ar.Length - 1
-            If clsSec.PassLevel(likGroup, CDbl(ar(i).Item(3)), CInt(ar(i).Item(4))) Then
+            If clsSec.PassLevel(accessLevel, CDbl(ar(i).Item(3)), CInt(ar(i).Item(4))) Then
                 If Common.clsCommon.SystemSettings.CurentLanguage = Utilities.clsLanguage.Language.Arabic Then
                     lstAllowedProcedures.Items.Add(ar(i).Item(1))
                 Else : lstAllowedProcedures.Items.Add(ar(i).Item(2))
@@ -236,16 +236,16 @@ Partial Public Class frmGroupPrivilages
     End Sub
 
     Private Sub btnDenySystem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDenySystem.Click
-        Dim rrr As DataRow()
+        Dim rows As DataRow()
         Dim i As Integer
         Dim AddRow As DataRow
 
         For i = lstAllowedSystems.SelectedItems.Count - 1 To 0 Step -1
             With dtPrivilages
-                rrr = .Select("group =  " & cmbGroups.SelectedValue & " AND system = " & dtAllowedSystems.Rows(lstAllowedSystems.SelectedIndices.Item(i)).Item(0))
+                rows = .Select("group =  " & cmbGroups.SelectedValue & " AND system = " & dtAllowedSystems.Rows(lstAllowedSystems.SelectedIndices.Item(i)).Item(0))
                 ' Deleting an Added row removes it outright, so allowing and then denying before a
                 ' save sends nothing.
-                If rrr.Length > 0 Then rrr(0).Delete()
+                If rows.Length > 0 Then rows(0).Delete()
             End With
 
             AddRow = dtsystemAccessLog.NewRow

@@ -68,8 +68,8 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
         For i As Int32 = 0 To dtSystems.Rows.Count - 1
             ' Having any privilege row for the user and system counts as allowed. That row's
             ' active column sets the item's check state.
-            Dim [rows] As DataRow() = dtPrivilages.Select("user = " & CStr(user) & " AND system = " & dtSystems.Rows(i)(0))
-            If [rows].Length = 0 Then
+            Dim rows As DataRow() = dtPrivilages.Select("user = " & CStr(user) & " AND system = " & dtSystems.Rows(i)(0))
+            If rows.Length = 0 Then
                 dtDeniedSystems.ImportRow(dtSystems.Rows(i))
                 If SystemSettings.CurentLanguage = clsLanguage.Language.Arabic Then
                     lstDeniedSystems.Items.Add(dtSystems.Rows(i)(1))
@@ -79,9 +79,9 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
             Else
                 dtAllowedSystems.ImportRow(dtSystems.Rows(i))
                 If SystemSettings.CurentLanguage = clsLanguage.Language.Arabic Then
-                    lstAllowedSystems.Items.Add(dtSystems.Rows(i)(1), [rows](0)(3))
+                    lstAllowedSystems.Items.Add(dtSystems.Rows(i)(1), rows(0)(3))
                 Else
-                    lstAllowedSystems.Items.Add(dtSystems.Rows(i)(2), [rows](0)(3))
+                    lstAllowedSystems.Items.Add(dtSystems.Rows(i)(2), rows(0)(3))
                 End If
 
             End If
@@ -130,8 +130,8 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
         Dim hlevel As Double
         Dim Str As String
         Dim acl As String
-        Dim [rows] As DataRow() = dtPrivilages.Select("user = " & CStr(user) & " AND system = " & CStr(sys))
-        If [rows].Length > 0 Then
+        Dim rows As DataRow() = dtPrivilages.Select("user = " & CStr(user) & " AND system = " & CStr(sys))
+        If rows.Length > 0 Then
             acl = CStr(IIf(rows(0)(2) Is DBNull.Value, "", rows(0)(2)))
             ' Each word is an 8-character hex slice of the access level string, so word N covers
             ' characters N*8-7 through N*8. For example, word 2 is characters 9 to 16.
@@ -159,16 +159,16 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
             End If
 
             clsSec.ReplaceString(acl, (word * 8) - 7, Str)
-            [rows](0)(2) = acl
+            rows(0)(2) = acl
         End If
     End Sub
     Private Sub RemoveLevel(ByVal user As String, ByVal sys As Long, ByVal word As Long, ByVal level As Double)
         Dim levelTemp As Double
         Dim Str As String
         Dim acl As String
-        Dim [rows] As DataRow() = dtPrivilages.Select("user = " & user & " AND system = " & CStr(sys))
-        If [rows].Length > 0 Then
-            acl = CStr([rows](0)(2))
+        Dim rows As DataRow() = dtPrivilages.Select("user = " & user & " AND system = " & CStr(sys))
+        If rows.Length > 0 Then
+            acl = CStr(rows(0)(2))
             ' This uses the same 8-character word layout as AddLevel. The level is subtracted, so
             ' this is only reached for procedures listed as allowed.
             Str = Mid(acl, (word * 8) - 7, 8)
@@ -187,7 +187,7 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
                 acl &= New String("0", (8 * word) - Len(acl))
             End If
             clsSec.ReplaceString(acl, (word * 8) - 7, Str)
-            [rows](0)(2) = acl
+            rows(0)(2) = acl
         End If
     End Sub
     Private Sub btnAllowSystem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAllowSystem.Click
@@ -198,13 +198,13 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
                 ' The column positions are user, system, accessLevel, active, expiryDate,
                 ' interfaceLanguage, which is the same order the INSERT in btnSave relies on. A
                 ' new grant starts with an empty access level and active set to 1.
-                Dim [row] As DataRow = .NewRow()
+                Dim row As DataRow = .NewRow()
                 row(0) = cmbUsers.SelectedValue
                 row(1) = dtDeniedSystems.Rows(lstDeniedSystems.SelectedIndices(i))(0)
                 row(2) = ""
                 row(3) = 1
                 row(5) = CommonUser.GetUserInterfaceLanguage(CInt(cmbUsers.SelectedValue))
-                .Rows.Add([row])
+                .Rows.Add(row)
             End With
             Dim rr As DataRow = dtsystemAccessLog.NewRow
             rr("Allowed") = True
@@ -224,9 +224,9 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
             With dtPrivilages
                 ' Delete only marks the row, so btnSave can still find it through
                 ' GetChanges(Deleted).
-                Dim [rows] As DataRow() = .Select("user =  " & cmbUsers.SelectedValue & " AND system = " & dtAllowedSystems.Rows(lstAllowedSystems.SelectedIndices(i))(0))
-                If [rows].Length > 0 Then
-                    [rows](0).Delete()
+                Dim rows As DataRow() = .Select("user =  " & cmbUsers.SelectedValue & " AND system = " & dtAllowedSystems.Rows(lstAllowedSystems.SelectedIndices(i))(0))
+                If rows.Length > 0 Then
+                    rows(0).Delete()
                 End If
             End With
             Dim rr As DataRow = dtsystemAccessLog.NewRow
@@ -312,14 +312,13 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
     End Sub
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Dim row As DataRow, cmd As String
-        Dim UpdatedRecords, deletedRecords, addedRecords, savedPrivilages As New DataTable
-        Dim ex As Exception
+        Dim updatedRecords, deletedRecords, addedRecords As New DataTable
         Try
             ' GetChanges returns Nothing when there are no rows in the given state, so each block
-            ' below is guarded. This table holds the added rows.
-            UpdatedRecords = dtPrivilages.GetChanges(DataRowState.Added)
+            ' below is guarded.
+            addedRecords = dtPrivilages.GetChanges(DataRowState.Added)
             deletedRecords = dtPrivilages.GetChanges(DataRowState.Deleted)
-            savedPrivilages = dtPrivilages.GetChanges(DataRowState.Modified)
+            updatedRecords = dtPrivilages.GetChanges(DataRowState.Modified)
             cnPririnor.Open()
             ' Deletions run first, so copying a group, which deletes a user's rows and re-adds the
             ' same user and system keys, does not collide on insert.
@@ -338,11 +337,11 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
                 Next
 
             End If
-            If Not savedPrivilages Is Nothing Then
+            If Not updatedRecords Is Nothing Then
                 cmd = "UPDATE cmnPrivilages SET accessLevel = @accessLevel, active = @active, expiryDate = @expiryDate," & _
                       " interfaceLanguage = @interfaceLanguage " & _
                       "WHERE [user] = @user AND system = @system"
-                For Each row In savedPrivilages.Rows()
+                For Each row In updatedRecords.Rows()
                     cm.Parameters.Clear()
                     cm.CommandText = cmd
                     With row
@@ -356,10 +355,10 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
                     cm.ExecuteNonQuery()
                 Next
             End If
-            If Not UpdatedRecords Is Nothing Then
+            If Not addedRecords Is Nothing Then
                 cmd = "INSERT INTO cmnPrivilages VALUES(@user, @system, @accessLevel, @active, @expiryDate, @interfaceLanguage)"
                 cm.CommandText = cmd
-                For Each row In UpdatedRecords.Rows()
+                For Each row In addedRecords.Rows()
                     cm.Parameters.Clear()
                     With row
                         cm.Parameters.Add(New SqlParameter("@user", row("user")))
@@ -400,7 +399,7 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
             GroupName = ""
             ' The edits count as saved only now; after an error they stay pending for another Save.
             dtPrivilages.AcceptChanges()
-        Catch ex
+        Catch ex As Exception
             MessageBox.Show(ex.Message)
         Finally
             cnPririnor.Close()
@@ -409,9 +408,9 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
     Private Sub lstAllowedSystems_ItemCheck(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles lstAllowedSystems.ItemCheck
         ' ItemCheck fires before the check state changes, so NewValue holds the state being set.
         ' It is stored in the active column (index 3).
-        Dim [row] As DataRow() = dtPrivilages.Select("user = " & cmbUsers.SelectedValue & " AND system = " & dtAllowedSystems.Rows(e.Index)(0))
-        If [row].Length > 0 Then
-            [row](0)(3) = e.NewValue
+        Dim row As DataRow() = dtPrivilages.Select("user = " & cmbUsers.SelectedValue & " AND system = " & dtAllowedSystems.Rows(e.Index)(0))
+        If row.Length > 0 Then
+            row(0)(3) = e.NewValue
         End If
     End Sub
     Private Sub chkDeniedSystems_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkDeniedSystems.CheckedChanged
@@ -459,13 +458,13 @@ Public Class frmPrivilages : Inherits Common.frmGeneralForm
         dtAllowedSystems = dtSystems.Clone()
         dtDeniedSystems = dtSystems.Clone()
         For i As Int32 = 0 To dtSystems.Rows.Count - 1
-            Dim [rows] As DataRow() = dtPrivilages.Select("user = " & cmbUsers.SelectedValue & " AND system = " & dtSystems.Rows(i)(0))
-            If [rows].Length = 0 Then
+            Dim rows As DataRow() = dtPrivilages.Select("user = " & cmbUsers.SelectedValue & " AND system = " & dtSystems.Rows(i)(0))
+            If rows.Length = 0 Then
                 dtDeniedSystems.ImportRow(dtSystems.Rows(i))
                 lstDeniedSystems.Items.Add(dtSystems.Rows(i)(IIf(SystemSettings.CurentLanguage = clsLanguage.Language.Arabic, 1, 2)))
             Else
                 dtAllowedSystems.ImportRow(dtSystems.Rows(i))
-                lstAllowedSystems.Items.Add(dtSystems.Rows(i)(IIf(SystemSettings.CurentLanguage = clsLanguage.Language.Arabic, 1, 2)), [rows](0)(3))
+                lstAllowedSystems.Items.Add(dtSystems.Rows(i)(IIf(SystemSettings.CurentLanguage = clsLanguage.Language.Arabic, 1, 2)), rows(0)(3))
             End If
         Next
         lstDeniedProcedures.Items.Clear()

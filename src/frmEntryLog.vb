@@ -99,16 +99,16 @@ Public Class frmEntryLog
 
         ' When Browse returns Nothing, the grid and dtLog keep their previous contents.
         If Not drField Is Nothing Then
-            Dim obj As New Common.clsSecurity
-            obj.Connection = cnPririnor
-            Dim dcTable As New DataTable
+            Dim RecordLog As New Common.clsSecurity
+            RecordLog.Connection = cnPririnor
+            Dim dtRecordLog As New DataTable
 
             ' The id comes from the "id" alias built above, so that alias must not be renamed.
-            dcTable = obj.GetRecordLog(CStr(dsTables.Tables("logReports").Rows(cmbTable.SelectedIndex).Item("tableName")), CStr(drField("id")), False)
+            dtRecordLog = RecordLog.GetRecordLog(CStr(dsTables.Tables("logReports").Rows(cmbTable.SelectedIndex).Item("tableName")), CStr(drField("id")), False)
 
 
-            grdLog.DataSource = dcTable
-            dtLog = dcTable
+            grdLog.DataSource = dtRecordLog
+            dtLog = dtRecordLog
         End If
     End Sub
 

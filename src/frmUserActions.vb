@@ -52,8 +52,8 @@ Public Class frmUserActions
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
 
-        Dim tmp As New Utilities.clsCommon
-        tmp.ExportTableToExcel(dtLog, cmbTable.Text & "_Log")
+        Dim cm As New Utilities.clsCommon
+        cm.ExportTableToExcel(dtLog, cmbTable.Text & "_Log")
     End Sub
 
     Private Sub ChkUser_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChkUser.CheckedChanged
